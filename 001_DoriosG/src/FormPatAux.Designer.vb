@@ -1,0 +1,50 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class FormPatAux
+    Inherits System.Windows.Forms.Form
+
+    'フォームがコンポーネントの一覧をクリーンアップするために dispose をオーバーライドします。
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal Disposing As Boolean)
+        If Disposing Then
+            If Not (components Is Nothing) Then
+                components.Dispose()
+            End If
+        End If
+        MyBase.Dispose(Disposing)
+    End Sub
+
+    'Windows フォーム デザイナで必要です。
+    Private components As System.ComponentModel.IContainer
+
+    Public WithEvents Text1 As System.Windows.Forms.TextBox
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.Text1 = New System.Windows.Forms.TextBox()
+        Me.SuspendLayout()
+        '
+        'Text1
+        '
+        Me.Text1.AcceptsReturn = True
+        Me.Text1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.Text1.Location = New System.Drawing.Point(0, 0)
+        Me.Text1.Multiline = True
+        Me.Text1.Name = "Text1"
+        Me.Text1.ReadOnly = True
+        Me.Text1.ScrollBars = System.Windows.Forms.ScrollBars.Vertical
+        Me.Text1.Size = New System.Drawing.Size(464, 373)
+        Me.Text1.TabIndex = 0
+        '
+        'FormPatAux
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 12.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(464, 373)
+        Me.Controls.Add(Me.Text1)
+        Me.MinimizeBox = False
+        Me.Name = "FormPatAux"
+        Me.Text = "パターン"
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+End Class
