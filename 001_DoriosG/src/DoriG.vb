@@ -3,6 +3,7 @@ Module DoriG
     Public Const ProjectName = "DoriosG"
     Public Const ProductID = "0505-7517"
     Public Const ProjectNo = 5
+    Public Const RvProbF = 1 '問題フォルダーの変更は［ツール］―［フォルダーの変更］
     Public ChapName, SecName, SecGrade As String
     Public PNo1, PNo2 As Integer
     Public PatF(43) As Boolean

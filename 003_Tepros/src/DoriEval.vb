@@ -2324,7 +2324,7 @@ Module DoriEval
         ' Returns "" at the start of the text.
         If P > 0 Then Return Mid(WP, P, 1) Else Return ""
     End Function
-    Private Function GetNonExp(ByVal WP As String, ByRef P As Integer) As String
+    Public Function GetNonExp(ByVal WP As String, ByRef P As Integer) As String
         'Get non expression in patern
         Dim p0 As Integer
         ' P is on the opening "&". The text up to and including the next "&" is returned

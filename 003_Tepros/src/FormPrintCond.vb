@@ -516,7 +516,7 @@ Friend Class FormPrintCond
             If StartLine > 0 Then
                 PrintT()
             Else
-                PrinterObject.HasMorePages = True
+                PrinterObject.HasMorePages = False
             End If
         Catch ex As NextPageException
             ' This ends the current page and asks for another.

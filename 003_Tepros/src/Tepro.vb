@@ -10,6 +10,7 @@ Module Tepro
 
     Public Const ProductID = "0805-1382"
     Public Const ProjectNo = 8
+    Public Const RvProbF = 4 '問題フォルダーの変更は［ドリオス］―［フォルダーの変更］
     Public Const MPS = 10    'NPaper*NSize  Max　Index
     Public Const MFile = 7   'UserFile 0-7 Max Index
     Public Structure PrintStyle
