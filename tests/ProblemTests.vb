@@ -1,0 +1,19 @@
+Imports Tepros.DoriSub
+
+Public Class ProblemTests
+    Private Function Make(ByVal Def As String, ByVal Problem As String, ByVal Answer As String) As String()
+        Tepros.DoriEval.SetInit()
+        Array.Clear(Pat, 0, Pat.Length)
+        Pat(0) = Def : Pat(2) = Problem : Pat(3) = Answer
+        Dim Pro(100) As String
+        Answering(Sub() Tepros.DoriEval.MakePro(Pro))
+        Return Pro
+    End Function
+
+    <Fact>
+    Public Sub TextBetweenAmpersandsIsKeptAsWrittenWhileExpressionsAreRewritten()
+        Dim Pro = Make("#=2", "{a=#}&1*x+0 = 2*3^1 (y)&a*x+0", "&0+x-0&[a*3]")
+        Assert.Equal("&1*x+0 = 2*3^1 (y)&2･x", Pro(1))
+        Assert.Equal("&0+x-0&6", Pro(11))
+    End Sub
+End Class
