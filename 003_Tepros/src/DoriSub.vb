@@ -295,6 +295,48 @@ Module DoriSub
 ErrRtn:
         srClose()
     End Sub
+    ''' <summary>
+    ''' The problem folder (from the registry section that RegPath.dat names when installed) and
+    ''' the default screen, printer and text settings, which a settings file may then override.
+    ''' </summary>
+    Public Sub SetDefaults()
+        If ProgramFolderF Then
+            GetRegPath()
+            ProbPath = GetSetting("ZalvoLix", RegPathDori, _
+            "ProbPath", IO.Path.Combine(SysPath, "Problem"))
+        Else
+            ProbPath = IO.Path.Combine(SysPath, "Problem")
+        End If
+
+        ScreenFontName = "ＭＳ ゴシック"
+        ScreenFontSize = 11.0!
+        DisplayWidth = 200.0!
+        DisplayHeight = 800.0!
+        DisplayMarginTop = 1.0!
+        DisplayMarginBottom = 5.0!
+        DisplayMarginLeft = 1.0!
+        DisplayMarginRight = 5.0!
+        DisplayFontName = "ＭＳ ゴシック"
+        DisplayFontSize = 11.0!
+
+        PaperKind = "B4"
+        PaperLand = False
+        PrinterMarginTop = 10.0!
+        PrinterMarginBottom = 10.0!
+        PrinterMarginLeft = 10.0!
+        PrinterMarginRight = 10.0!
+        PrinterFontName = "ＭＳ 明朝"
+        PrinterFontSize = 11.0!
+
+        TextFontName = "ＭＳ ゴシック"
+        TextFontSize = 11.0!
+        TextFontBold = False
+        TextFontItalic = False
+        ' The colors are stored as OLE color integers, the same form that LoadTepros reads back
+        ' from Tepros.dat.
+        TextBackColor = System.Drawing.ColorTranslator.ToOle(System.Drawing.Color.White)
+        TextForeColor = System.Drawing.ColorTranslator.ToOle(System.Drawing.Color.Black)
+    End Sub
     Public Sub SaveChapName()
         SaveChapNameA(ProbPath, Chapter)
     End Sub

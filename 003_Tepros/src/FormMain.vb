@@ -650,42 +650,7 @@ Friend Class FormMain
 
         FileName = Path.Combine(LocalAppDataPath, "Tepros.dat")
 
-        If ProgramFolderF Then
-            DoriSub.GetRegPath()
-            DoriSub.ProbPath = GetSetting("ZalvoLix", DoriSub.RegPathDori, _
-            "ProbPath", Path.Combine(SysPath, "Problem"))
-        Else
-            DoriSub.ProbPath = Path.Combine(SysPath, "Problem")
-        End If
-
-        DoriSub.ScreenFontName = "ＭＳ ゴシック"
-        DoriSub.ScreenFontSize = 11.0!
-        DoriSub.DisplayWidth = 200.0!
-        DoriSub.DisplayHeight = 800.0!
-        DoriSub.DisplayMarginTop = 1.0!
-        DoriSub.DisplayMarginBottom = 5.0!
-        DoriSub.DisplayMarginLeft = 1.0!
-        DoriSub.DisplayMarginRight = 5.0!
-        DoriSub.DisplayFontName = "ＭＳ ゴシック"
-        DoriSub.DisplayFontSize = 11.0!
-
-        DoriSub.PaperKind = "B4"
-        DoriSub.PaperLand = False
-        DoriSub.PrinterMarginTop = 10.0!
-        DoriSub.PrinterMarginBottom = 10.0!
-        DoriSub.PrinterMarginLeft = 10.0!
-        DoriSub.PrinterMarginRight = 10.0!
-        DoriSub.PrinterFontName = "ＭＳ 明朝"
-        DoriSub.PrinterFontSize = 11.0!
-
-        DoriSub.TextFontName = "ＭＳ ゴシック"
-        DoriSub.TextFontSize = 11.0!
-        DoriSub.TextFontBold = False
-        DoriSub.TextFontItalic = False
-        ' The colors are stored as OLE color integers, the same form that srReadData restores
-        ' below.
-        DoriSub.TextBackColor = System.Drawing.ColorTranslator.ToOle(System.Drawing.Color.White)
-        DoriSub.TextForeColor = System.Drawing.ColorTranslator.ToOle(System.Drawing.Color.Black)
+        DoriSub.SetDefaults()
 
         ' Defaults are already set, so a missing or short file leaves the remaining fields at
         ' their defaults. Fields read before a failure keep the file's values.
