@@ -39,6 +39,19 @@ Module Ui
         End Try
     End Sub
 
+    ''' <summary>
+    ''' A copy of the shipped problem bank, recorded as the problem folder the way SetFiles does.
+    ''' </summary>
+    Public Bank As String
+
+    Public Sub UseBank()
+        If Bank Is Nothing Then
+            Bank = Path.Combine(NewFolder(), "Problem")
+            My.Computer.FileSystem.CopyDirectory(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Problem"), Bank)
+        End If
+        SaveSetting("ZalvoLix", "Tepros5", "ProbPath", Bank)
+    End Sub
+
     ''' <summary>A fresh empty folder under the temporary folder.</summary>
     Public Function NewFolder() As String
         Dim D As String = Path.Combine(Path.GetTempPath(), "dori-" & Guid.NewGuid().ToString("N"))

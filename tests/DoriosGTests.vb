@@ -1,0 +1,49 @@
+Imports System.Reflection
+
+Public Class DoriosGTests
+    <Fact>
+    Public Sub StartRefusesProblemEditingInTheTrialBeforeAnyWindowOpens()
+        Dim App As New DoriosG.My.MyApplication
+        Dim E As New ApplicationServices.StartupEventArgs(New ObjectModel.ReadOnlyCollection(Of String)(New List(Of String)))
+        Dim Startup = GetType(DoriosG.My.MyApplication).GetMethod("MyApplication_Startup", BindingFlags.NonPublic Or BindingFlags.Instance)
+        Shown.Clear()
+        Answering(Sub() Startup.Invoke(App, {App, E}))
+        Assert.True(E.Cancel)
+        Assert.StartsWith("体験版です。", Shown.First())
+        Assert.Equal("体験版のため編集できません。", Shown.Last())
+        Assert.Empty(Application.OpenForms.OfType(Of DoriosG.FormMain))
+    End Sub
+
+    <Fact>
+    Public Sub BehindTheGateTheMainWindowShowsTheChapters()
+        DoriosGApp.Main()
+        Assert.True(DForms.FormChap.Visible)
+        Assert.Same(DForms.FormMain, DForms.FormChap.MdiParent)
+        Assert.Equal("正負の数", DForms.FormChap.DataGridView1.Rows(0).Cells(0).Value)
+        Assert.Equal("文字式", DForms.FormChap.DataGridView1.Rows(1).Cells(0).Value)
+    End Sub
+End Class
+
+''' <summary>
+''' DoriosG's FormMain, created behind the licence gate: the test's own call makes the user a
+''' licensed one, on a copy of the problem bank.
+''' </summary>
+Module DoriosGApp
+    Private Started As Boolean
+
+    Public ReadOnly Property DForms As DoriosG.My.MyProject.MyForms
+        Get
+            Return DoriosG.My.MyProject.Forms
+        End Get
+    End Property
+
+    Public Function Main() As DoriosG.FormMain
+        If Not Started Then
+            Started = True
+            UseBank()
+            DoriosG.VBAll.UsableA = True
+            Answering(Sub() DForms.FormMain.Show())
+        End If
+        Return DForms.FormMain
+    End Function
+End Module

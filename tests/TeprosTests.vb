@@ -1,0 +1,49 @@
+''' <summary>
+''' Tepros as a new user starts it: FormMain is started once, on a copy of the problem bank that
+''' is recorded as SetFiles records it.
+''' </summary>
+Module TeprosApp
+    Public StartMessages As List(Of String)
+
+    Public ReadOnly Property TForms As Tepros.My.MyProject.MyForms
+        Get
+            Return Tepros.My.MyProject.Forms
+        End Get
+    End Property
+
+    Public Function Main() As Tepros.FormMain
+        If StartMessages Is Nothing Then
+            UseBank()
+            Shown.Clear()
+            Answering(Sub() TForms.FormMain.Show())
+            StartMessages = New List(Of String)(Shown)
+        End If
+        Return TForms.FormMain
+    End Function
+End Module
+
+Public Class TeprosTests
+    <Fact>
+    Public Sub StartsAsATrialUserWithTheEditorAndTheRecordedProblemFolder()
+        Dim F = TeprosApp.Main()
+        Assert.StartsWith("体験版です。", StartMessages(0))
+        Assert.DoesNotContain(StartMessages, Function(M) M.Contains("問題フォルダーが見つかりません"))
+        Assert.Equal("テプロス【体験ユーザー様】", F.Text)
+        Assert.True(TForms.FormTepros.Visible)
+        Assert.Equal(Bank, Tepros.DoriSub.ProbPath)
+        Assert.Equal("正負の数", Tepros.DoriSub.Chapter(1).Name)
+        Assert.Equal("文字式", Tepros.DoriSub.Chapter(2).Name)
+    End Sub
+
+    <Fact>
+    Public Sub HelpVersionShowsTheProgramAndItsUser()
+        Dim F = TeprosApp.Main()
+        Dim Text As String = Nothing
+        Answering(Sub() F.mnuHelpVersion.PerformClick(), OnDialog:=Sub(D)
+                                                                       Text = D.Controls(0).Text
+                                                                       D.Close()
+                                                                   End Sub)
+        Assert.Contains("テプロス", Text)
+        Assert.Contains("体験ユーザー", Text)
+    End Sub
+End Class
