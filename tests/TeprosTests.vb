@@ -46,4 +46,22 @@ Public Class TeprosTests
         Assert.Contains("テプロス", Text)
         Assert.Contains("体験ユーザー", Text)
     End Sub
+
+    <Fact>
+    Public Sub PrintsATextOfSeveralPagesInTwoColumnsWithEveryLineOnceAndInOrder()
+        Dim F = TeprosApp.Main()
+        Dim Lines = Enumerable.Range(1, 150).Select(Function(I) "行" & I.ToString("000")).ToArray()
+        TForms.FormTepros.Text1.Text = String.Join(vbCrLf, Lines)
+        Dim Before = PdfFiles()
+        ' The test's own call makes the user a licensed one, who may print.
+        Tepros.VBAll.UsableA = True
+        Try
+            Answering(Sub() F.MenuPrint2.PerformClick(), OnDialog:=Sub(D) CType(D, Tepros.FormPrintCond).btnPrint.PerformClick())
+        Finally
+            Tepros.VBAll.UsableA = False
+        End Try
+        Dim Printed = PrintedPdf(Before)
+        Assert.Equal(Lines, Text.RegularExpressions.Regex.Matches(Printed.Text, "行\d{3}").Cast(Of Text.RegularExpressions.Match).Select(Function(M) M.Value))
+        Assert.InRange(Printed.Pages, 2, 3)
+    End Sub
 End Class

@@ -14,6 +14,7 @@ Module Ui
     ''' </summary>
     Public Sub Answering(ByVal Job As Action, Optional ByVal Answer As DialogResult = DialogResult.OK, Optional ByVal OnDialog As Action(Of Form) = Nothing)
         Dim T As New Timer With {.Interval = 150}
+        Dim Handled As New HashSet(Of Form)
         AddHandler T.Tick, Sub()
                                For Each F As Form In Application.OpenForms.Cast(Of Form).ToList()
                                    If Not F.Modal OrElse Not F.Visible Then Continue For
@@ -21,12 +22,10 @@ Module Ui
                                        Shown.Add(CStr(F.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(F)))
                                        F.DialogResult = Answer
                                        F.Close()
-                                   ElseIf OnDialog IsNot Nothing Then
-                                       T.Stop()
-                                       OnDialog(F)
-                                       T.Start()
-                                   Else
-                                       F.Close()
+                                   ElseIf Handled.Add(F) Then
+                                       ' The dialog is handled from its own message loop, so that
+                                       ' the boxes it opens are answered too.
+                                       If OnDialog Is Nothing Then F.Close() Else F.BeginInvoke(OnDialog, F)
                                    End If
                                Next
                            End Sub
@@ -51,6 +50,37 @@ Module Ui
         End If
         SaveSetting("ZalvoLix", "Tepros5", "ProbPath", Bank)
     End Sub
+
+    ''' <summary>
+    ''' Waits for the PDF printer to write a file that was not there before, and gives its text in
+    ''' the order it was drawn, and its page count.
+    ''' </summary>
+    Public Function PrintedPdf(ByVal Before As String()) As (Text As String, Pages As Integer)
+        Dim Dir As String = Environment.GetEnvironmentVariable("PDF_OUT")
+        For I As Integer = 1 To 120
+            Dim NewFiles = If(Directory.Exists(Dir), Directory.GetFiles(Dir, "*.pdf").Except(Before).ToArray(), {})
+            If NewFiles.Length > 0 Then
+                Threading.Thread.Sleep(1000)
+                Dim Info As String = Run("pdfinfo", NewFiles(0))
+                Dim Pages As Integer = CInt(Info.Split({vbLf}, StringSplitOptions.None).First(Function(L) L.StartsWith("Pages:")).Substring(6).Trim())
+                Return (Run("pdftotext", "-raw " & NewFiles(0) & " -"), Pages)
+            End If
+            Threading.Thread.Sleep(500)
+        Next
+        Throw New TimeoutException("no PDF printed")
+    End Function
+
+    Public Function PdfFiles() As String()
+        Dim Dir As String = Environment.GetEnvironmentVariable("PDF_OUT")
+        Return If(Directory.Exists(Dir), Directory.GetFiles(Dir, "*.pdf"), {})
+    End Function
+
+    Private Function Run(ByVal Program As String, ByVal Args As String) As String
+        Dim P = Process.Start(New ProcessStartInfo(Program, Args) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Dim Output As String = P.StandardOutput.ReadToEnd()
+        P.WaitForExit()
+        Return Output
+    End Function
 
     ''' <summary>A fresh empty folder under the temporary folder.</summary>
     Public Function NewFolder() As String

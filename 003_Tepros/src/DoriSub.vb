@@ -789,11 +789,19 @@ ErrRtn:
         ' Display unit on a printer is hundredths of an inch, the same unit as the page settings
         ' below.
         PrinterObject.Graphics.PageUnit = GraphicsUnit.Display
+        ' Mono draws on a printer in points whatever the page unit, while it measures in that unit:
+        ' this maps hundredths of an inch onto points (text then prints at 72% of its size).
+        If Not PreviewF And Type.GetType("Mono.Runtime") IsNot Nothing Then PrinterObject.Graphics.ScaleTransform(0.72F, 0.72F)
         With PrintDocument1.DefaultPageSettings
             W1 = .PaperSize.Width 'GraphicsUnit 1/100 inch
             H1 = .PaperSize.Height 'GraphicsUnit 1/100 inch
             PrintableWidth = .PrintableArea.Width 'GraphicsUnit 1/100 inch
             PrintableHeight = .PrintableArea.Height 'GraphicsUnit 1/100 inch
+            ' Mono reports an empty printable area: the whole sheet is printable there.
+            If PrintableWidth = 0 Then
+                PrintableWidth = W1
+                PrintableHeight = H1
+            End If
             ' Paper and printable sizes are treated as portrait values, so landscape swaps them.
             If .Landscape Then
                 Swap(H1, W1)

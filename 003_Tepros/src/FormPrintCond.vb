@@ -168,7 +168,7 @@ Friend Class FormPrintCond
                 .Items.Add(p)
                 ' There is no Exit For, so when several sizes share a Kind the last one is
                 ' selected. When none match, the first size is used.
-                If p.Kind.ToString = PStyle(PSNo).PaperKind Then
+                If GetPaperKind(p) = PStyle(PSNo).PaperKind Then
                     .SelectedIndex = .Items.Count - 1
                 End If
             Next
@@ -193,7 +193,7 @@ Friend Class FormPrintCond
         p = PStyle
         With p(PSNo)
             For i = 0 To cmbPaperSize.Items.Count - 1
-                If CType(cmbPaperSize.Items.Item(i), PaperSize).Kind.ToString = .PaperKind Then
+                If GetPaperKind(cmbPaperSize.Items.Item(i)) = .PaperKind Then
                     cmbPaperSize.SelectedIndex = i
                     Exit For
                 End If
@@ -387,7 +387,7 @@ Friend Class FormPrintCond
         ' Writes through p go straight into PStyle.
         p = PStyle
         With p(PSNo)
-            .PaperKind = CType(cmbPaperSize.SelectedItem, PaperSize).Kind.ToString
+            .PaperKind = GetPaperKind(cmbPaperSize.SelectedItem)
 
             If OptionLand.Checked Then
                 .PaperLand = True

@@ -104,7 +104,7 @@ Partial Friend Class FormSetPaper
       Me.cmbPaperSize.Items.Add(D)
       ' The paper is matched by its Kind name as stored by GetOption. If several sizes share a
       ' Kind, the last one wins.
-      If D.Kind.ToString = PaperKind Then Me.cmbPaperSize.SelectedIndex = Me.cmbPaperSize.Items.Count - 1
+      If GetPaperKind(D) = PaperKind Then Me.cmbPaperSize.SelectedIndex = Me.cmbPaperSize.Items.Count - 1
     Next D
     If cmbPaperSize.SelectedIndex < 0 Then cmbPaperSize.SelectedIndex = 0
   End Sub
@@ -217,7 +217,7 @@ Partial Friend Class FormSetPaper
   Private Sub GetOption()
     PrinterName = Me.cmbPrinterName.Text
     PaperSize = CType(Me.cmbPaperSize.SelectedItem, System.Drawing.Printing.PaperSize)
-    PaperKind = PaperSize.Kind.ToString
+    PaperKind = GetPaperKind(PaperSize)
     If OptionLand.Checked Then
       PaperLand = True
     Else

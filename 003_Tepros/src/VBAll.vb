@@ -87,6 +87,17 @@ Module VBAll
     End Sub
 
 
+    ''' <summary>
+    ''' The paper's kind by name. Mono reports most sizes as Custom, so there the kind is read from
+    ''' the paper's name: "A4" gives A4, "B4 (JIS)" gives B4 and "B4 (ISO)" gives IsoB4.
+    ''' </summary>
+    Public Function GetPaperKind(ByVal P As System.Drawing.Printing.PaperSize) As String
+        Dim Name As String = Replace(P.PaperName, " (JIS)", "")
+        If Name.EndsWith(" (ISO)") Then Name = "Iso" & Replace(Name, " (ISO)", "")
+        If P.Kind = Printing.PaperKind.Custom And [Enum].IsDefined(GetType(Printing.PaperKind), Name) Then Return Name
+        Return P.Kind.ToString
+    End Function
+
     'レジストリ操作 整数の設定
     Public Sub SetKeyInt(ByVal FormName As String, ByVal KeyName As String, ByVal KeyValue As Integer)
         My.Computer.Registry.SetValue(RegPathProject & FormName, KeyName, CInt(KeyValue))
