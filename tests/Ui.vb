@@ -82,6 +82,47 @@ Module Ui
         Return Output
     End Function
 
+    ''' <summary>Answers a file dialog with the file at FullPath.</summary>
+    Public Function Choosing(ByVal FullPath As String) As Action(Of Form)
+        Return Sub(D)
+                   D.Controls.OfType(Of ComboBox)().Where(Function(C) C.GetType() Is GetType(ComboBox)).OrderBy(Function(C) C.Top).First().Text = FullPath
+                   CType(D.AcceptButton, Button).PerformClick()
+               End Sub
+    End Function
+
+    ''' <summary>Opens a menu as the mouse does, then clicks one of its items.</summary>
+    Public Sub Click(ByVal Menu As ToolStripMenuItem, ByVal Item As ToolStripMenuItem, Optional ByVal OnDialog As Action(Of Form) = Nothing, Optional ByVal Answer As DialogResult = DialogResult.OK)
+        Menu.ShowDropDown()
+        Answering(Sub() Item.PerformClick(), Answer, OnDialog)
+        Menu.HideDropDown()
+    End Sub
+
+    ''' <summary>Types S into Box, key by key, through the box's own key handling.</summary>
+    Public Sub TypeText(ByVal Box As TextBox, ByVal S As String)
+        Dim OnKeyPress = GetType(Control).GetMethod("OnKeyPress", BindingFlags.NonPublic Or BindingFlags.Instance)
+        For Each C As Char In S
+            Dim E As New KeyPressEventArgs(C)
+            OnKeyPress.Invoke(Box, {E})
+            If Not E.Handled Then Box.SelectedText = C
+        Next
+    End Sub
+
+    ''' <summary>Presses a shortcut key on a form, as its ProcessCmdKey receives it.</summary>
+    Public Function PressKey(ByVal F As Form, ByVal Key As Keys) As Boolean
+        Dim Msg As New Message
+        Dim Args As Object() = {Msg, Key}
+        Return CBool(F.GetType().GetMethod("ProcessCmdKey", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(F, Args))
+    End Function
+
+    ''' <summary>Writes a file in the code's own encoding (Shift_JIS).</summary>
+    Public Sub WriteSjis(ByVal FullPath As String, ByVal Text As String)
+        File.WriteAllText(FullPath, Text, System.Text.Encoding.GetEncoding("shift_jis"))
+    End Sub
+
+    Public Function ReadSjis(ByVal FullPath As String) As String
+        Return File.ReadAllText(FullPath, System.Text.Encoding.GetEncoding("shift_jis"))
+    End Function
+
     ''' <summary>A fresh empty folder under the temporary folder.</summary>
     Public Function NewFolder() As String
         Dim D As String = Path.Combine(Path.GetTempPath(), "dori-" & Guid.NewGuid().ToString("N"))
