@@ -90,6 +90,14 @@ Module Ui
                End Sub
     End Function
 
+    ''' <summary>Answers a folder dialog with the folder FullPath.</summary>
+    Public Function ChoosingFolder(ByVal Dialog As FolderBrowserDialog, ByVal FullPath As String) As Action(Of Form)
+        Return Sub(D)
+                   Dialog.SelectedPath = FullPath
+                   D.DialogResult = DialogResult.OK
+               End Sub
+    End Function
+
     ''' <summary>Opens a menu as the mouse does, then clicks one of its items.</summary>
     Public Sub Click(ByVal Menu As ToolStripMenuItem, ByVal Item As ToolStripMenuItem, Optional ByVal OnDialog As Action(Of Form) = Nothing, Optional ByVal Answer As DialogResult = DialogResult.OK)
         Menu.ShowDropDown()
@@ -109,7 +117,7 @@ Module Ui
 
     ''' <summary>Presses a shortcut key on a form, as its ProcessCmdKey receives it.</summary>
     Public Function PressKey(ByVal F As Form, ByVal Key As Keys) As Boolean
-        Dim Msg As New Message
+        Dim Msg As Message = Message.Create(F.Handle, &H100, CType(Key And Keys.KeyCode, IntPtr), IntPtr.Zero)
         Dim Args As Object() = {Msg, Key}
         Return CBool(F.GetType().GetMethod("ProcessCmdKey", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(F, Args))
     End Function

@@ -1,0 +1,74 @@
+''' <summary>Tepros's Edit menu, its shortcut keys and its right-click menu on the text editor.</summary>
+Public Class TeprosEditTests
+    Private ReadOnly F As Tepros.FormMain = TeprosApp.Main()
+    Private ReadOnly Box As TextBox = TForms.FormTepros.Text1
+
+    Private Sub Start(ByVal Text As String)
+        TForms.FormTepros.Activate()
+        Box.Text = Text
+        Box.SelectionStart = Text.Length
+    End Sub
+
+    <Fact>
+    Public Sub UndoAndRedoTakeBackAndRepeatTyping()
+        Start("前")
+        TypeText(Box, "後ろ")
+        Assert.Equal("前後ろ", Box.Text)
+        Click(F.MenuEdit, F.mnuUnDo)
+        Assert.Equal("前", Box.Text)
+        Click(F.MenuEdit, F.mnuReDo)
+        Assert.Equal("前後ろ", Box.Text)
+    End Sub
+
+    <Fact>
+    Public Sub ShortcutKeysAndTheRightClickMenuRunTheSameEdits()
+        Start("")
+        TypeText(Box, "abc")
+        Assert.True(PressKey(F, Keys.Control Or Keys.Z))
+        Assert.Equal("", Box.Text)
+        F.ContextMenuStrip1.Show(Box, New Point(5, 5))
+        F.pumReDo.PerformClick()
+        F.ContextMenuStrip1.Close()
+        Assert.Equal("abc", Box.Text)
+    End Sub
+
+    <Fact>
+    Public Sub CutCopyPasteAndDeleteWorkOnTheSelection()
+        Start("abc")
+        Box.Select(1, 1)
+        Click(F.MenuEdit, F.mnuCut)
+        Assert.Equal("ac", Box.Text)
+        Box.Select(2, 0)
+        Click(F.MenuEdit, F.mnuPaste)
+        Assert.Equal("acb", Box.Text)
+        Box.Select(0, 1)
+        Click(F.MenuEdit, F.mnuCopy)
+        Box.Select(3, 0)
+        Click(F.MenuEdit, F.mnuPaste)
+        Assert.Equal("acba", Box.Text)
+        Box.Select(1, 2)
+        Click(F.MenuEdit, F.mnuErase)
+        Assert.Equal("aa", Box.Text)
+    End Sub
+
+    <Fact>
+    Public Sub FindSelectsTheWordAndReplaceAllChangesEveryOne()
+        Start("x1 x2 x3")
+        Box.Select(0, 0)
+        Click(F.MenuEdit, F.mnuFind)
+        Dim R = TForms.FormReplace
+        R.cmbBefore.Text = "2"
+        Shown.Clear()
+        Answering(Sub() R.btnNext.PerformClick())
+        Assert.Equal("2", Box.SelectedText)
+        R.Close()
+        Box.Select(0, 0)
+        Click(F.MenuEdit, F.mnuReplace)
+        R = TForms.FormReplace
+        R.cmbBefore.Text = "x"
+        R.cmbAfter.Text = "y"
+        Answering(Sub() R.btnAllReplace.PerformClick())
+        R.Close()
+        Assert.Equal("y1 y2 y3", Box.Text)
+    End Sub
+End Class
