@@ -17,6 +17,8 @@ Module TeprosApp
             Shown.Clear()
             Answering(Sub() TForms.FormMain.Show())
             StartMessages = New List(Of String)(Shown)
+            ' Wide enough for every menu, as a user would make it.
+            TForms.FormMain.Width = 1200
         End If
         Return TForms.FormMain
     End Function

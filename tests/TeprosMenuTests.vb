@@ -1,0 +1,103 @@
+''' <summary>Tepros's Run, Formula, Picture, Tool, Window and Help menus.</summary>
+Public Class TeprosMenuTests
+    Private ReadOnly F As Tepros.FormMain = TeprosApp.Main()
+
+    <Fact>
+    Public Sub PrintIsDisabledInTheTrialWhileThePreviewRuns()
+        TForms.FormTepros.Activate()
+        TForms.FormTepros.Text1.Text = String.Join(vbCrLf, Enumerable.Range(1, 200).Select(Function(I) "行" & I))
+        Dim PrintEnabled As Boolean = True
+        Dim Preview As PrintPreviewDialog = Nothing
+        Shown.Clear()
+        Click(F.MenuExe, F.MenuPrint2, Sub(D)
+                                           If TypeOf D Is Tepros.FormPrintCond Then
+                                               PrintEnabled = CType(D, Tepros.FormPrintCond).btnPrint.Enabled
+                                               CType(D, Tepros.FormPrintCond).btnPreview.PerformClick()
+                                               D.Close()
+                                           Else
+                                               Preview = CType(D, PrintPreviewDialog)
+                                               D.Refresh()
+                                               D.Close()
+                                           End If
+                                       End Sub)
+        Assert.False(PrintEnabled)
+        Assert.NotNull(Preview)
+        Assert.Empty(Shown)
+    End Sub
+
+    <Fact>
+    Public Sub PrintStyleChangesAreSavedToPrintStyleDat()
+        Click(F.MenuExe, F.MenuPrint2, Sub(D)
+                                           Dim Cond = CType(D, Tepros.FormPrintCond)
+                                           Cond.cmbStyleName.SelectedIndex = 3
+                                           Cond.txtColN.Text = "3"
+                                           Cond.btnSave.PerformClick()
+                                           D.Close()
+                                       End Sub)
+        Assert.Equal("Ｂ５縦２段", Tepros.Tepro.PStyle(4).PrintStyleName)
+        Assert.Equal(3, Tepros.Tepro.PStyle(4).ColN)
+        Dim Saved = ReadSjis(Path.Combine(Tepros.VBAll.LocalAppDataPath, "PrintStyle.dat"))
+        Assert.Contains("Ｂ５縦２段" & Environment.NewLine & "B5,False,15,15,15,15,3,", Saved)
+    End Sub
+
+    <Fact>
+    Public Sub FormulaAndPictureLibrariesAreEditedSavedAndTheirNamesListed()
+        Click(F.MenuFormula, F.mnuEditFormula)
+        Dim Formula = TForms.FormFormula
+        Assert.Contains("解の公式", Formula.Text1.Text)
+        Formula.Text1.AppendText("三平方の定理" & vbCrLf & "a^2+b^2=c^2" & vbCrLf)
+        Formula.Activate()
+        Click(F.MenuFile, F.mnuSaveFile)
+        Assert.Contains("三平方の定理", ReadSjis(Path.Combine(Bank, "Formula.txt")))
+        Click(F.MenuFormula, F.mnuUsedFormula)
+        Assert.Contains("三平方の定理", TForms.FormNameList.List1.Items.Cast(Of Object).Select(Function(O) O.ToString()))
+        Click(F.MenuPicture, F.mnuEditPicture)
+        Assert.Contains("Sub Box(", TForms.FormPicLib.Text1.Text)
+        TForms.FormPicLib.Activate()
+        Click(F.MenuFile, F.mnuSaveFile)
+        Click(F.MenuPicture, F.mnuUsedPicture)
+        Assert.Contains("Box", TForms.FormNameList.List1.Items.Cast(Of Object).Select(Function(O) O.ToString()))
+    End Sub
+
+    <Fact>
+    Public Sub WindowMenuSwitchesBetweenTheEditorFormulaAndPictureWindows()
+        Click(F.MenuFormula, F.mnuEditFormula)
+        Click(F.MenuPicture, F.mnuEditPicture)
+        Click(F.MenuWindow, F.MenuWindowMain)
+        Assert.Same(TForms.FormTepros, F.ActiveMdiChild)
+        Click(F.MenuWindow, F.MenuWindowFormula)
+        Assert.Same(TForms.FormFormula, F.ActiveMdiChild)
+        Click(F.MenuWindow, F.MenuWindowPicture)
+        Assert.Same(TForms.FormPicLib, F.ActiveMdiChild)
+    End Sub
+
+    <Fact>
+    Public Sub TextSettingsApplyTheFontToTheOpenEditors()
+        Click(F.MenuTool, F.MenuTool1, Sub(D)
+                                           CType(D, Tepros.FormSetText).txtTextFontSize.Text = "16"
+                                           CType(D, Tepros.FormSetText).btnOk.PerformClick()
+                                       End Sub)
+        Assert.Equal(16, CInt(TForms.FormTepros.Text1.Font.Size))
+    End Sub
+
+    <Fact>
+    Public Sub ProblemEditingIsRefusedInTheTrial()
+        Shown.Clear()
+        Click(F.MenuTool, F.MenuToolPro)
+        Assert.Equal({"体験版のため編集できません。"}, Shown)
+    End Sub
+
+    <Fact>
+    Public Sub RegisteringAWrongProductIsRefusedAndTheTrialStays()
+        Shown.Clear()
+        Click(F.MenuHelp, F.mnuHelpResist, Sub(D)
+                                               CType(D, Tepros.FormProduct).txtUserName.Text = "山田太郎"
+                                               CType(D, Tepros.FormProduct).txtProductNo.Text = "0000-0000-0000-0000"
+                                               CType(D, Tepros.FormProduct).btnOK.PerformClick()
+                                           End Sub)
+        Assert.Contains("ユーザー名または製品番号が違います。", Shown)
+        Assert.False(Tepros.VBAll.RightUserF)
+        Assert.Equal("テプロス【体験ユーザー様】", F.Text)
+        Assert.True(F.mnuHelpResist.Available)
+    End Sub
+End Class
