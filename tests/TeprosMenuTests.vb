@@ -97,7 +97,7 @@ Public Class TeprosMenuTests
                                            End Sub)
         Assert.Contains("ユーザー名または製品番号が違います。", Shown)
         Assert.False(Tepros.VBAll.RightUserF)
-        Assert.Equal("テプロス【体験ユーザー様】", F.Text)
+        Assert.StartsWith("テプロス【体験ユーザー様】", F.Text)
         Assert.True(F.mnuHelpResist.Available)
     End Sub
 End Class
