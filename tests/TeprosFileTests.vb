@@ -4,6 +4,10 @@ Public Class TeprosFileTests
     Private ReadOnly Editor As Tepros.FormTepros = TForms.FormTepros
     Private ReadOnly Folder As String = NewFolder()
 
+    Public Sub New()
+        Editor.Activate()
+    End Sub
+
     Private Function TeprosFile(ByVal Name As String, ByVal Style As String, ByVal Body As String) As String
         Dim FullPath As String = Path.Combine(Folder, Name)
         WriteSjis(FullPath, ";ProjectName=Tepros" & vbCrLf & ";FileVersion=5.03" & vbCrLf & ";PrintStyleName=" & Style & vbCrLf & Body)

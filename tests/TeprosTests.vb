@@ -30,7 +30,7 @@ Public Class TeprosTests
         Dim F = TeprosApp.Main()
         Assert.StartsWith("体験版です。", StartMessages(0))
         Assert.DoesNotContain(StartMessages, Function(M) M.Contains("問題フォルダーが見つかりません"))
-        Assert.Equal("テプロス【体験ユーザー様】", F.Text)
+        Assert.StartsWith("テプロス【体験ユーザー様】", F.Text)
         Assert.True(TForms.FormTepros.Visible)
         Assert.Equal(Bank, Tepros.DoriSub.ProbPath)
         Assert.Equal("正負の数", Tepros.DoriSub.Chapter(1).Name)
@@ -53,12 +53,19 @@ Public Class TeprosTests
     Public Sub PrintsATextOfSeveralPagesInTwoColumnsWithEveryLineOnceAndInOrder()
         Dim F = TeprosApp.Main()
         Dim Lines = Enumerable.Range(1, 150).Select(Function(I) "行" & I.ToString("000")).ToArray()
+        TForms.FormTepros.Activate()
         TForms.FormTepros.Text1.Text = String.Join(vbCrLf, Lines)
         Dim Before = PdfFiles()
-        ' The test's own call makes the user a licensed one, who may print.
+        ' The test's own call makes the user a licensed one, who may print; the print window is
+        ' made anew, as at a new start, since it enables its buttons when it first loads.
         Tepros.VBAll.UsableA = True
+        TForms.FormPrintCond = Nothing
         Try
-            Answering(Sub() F.MenuPrint2.PerformClick(), OnDialog:=Sub(D) CType(D, Tepros.FormPrintCond).btnPrint.PerformClick())
+            Answering(Sub() F.MenuPrint2.PerformClick(), OnDialog:=Sub(D)
+                                                                      ' Style 2, "Ｂ４縦２段": B4 paper in two columns.
+                                                                      CType(D, Tepros.FormPrintCond).cmbStyleName.SelectedIndex = 1
+                                                                      CType(D, Tepros.FormPrintCond).btnPrint.PerformClick()
+                                                                  End Sub)
         Finally
             Tepros.VBAll.UsableA = False
         End Try

@@ -67,7 +67,7 @@ Module Ui
             End If
             Threading.Thread.Sleep(500)
         Next
-        Throw New TimeoutException("no PDF printed")
+        Throw New TimeoutException("no PDF printed; messages: " & String.Join(" | ", Shown))
     End Function
 
     Public Function PdfFiles() As String()
