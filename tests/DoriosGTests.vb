@@ -43,6 +43,8 @@ Module DoriosGApp
             UseBank()
             DoriosG.VBAll.UsableA = True
             Answering(Sub() DForms.FormMain.Show())
+            ' Wide enough for every menu, as a user would make it.
+            DForms.FormMain.Width = 1200
         End If
         Return DForms.FormMain
     End Function

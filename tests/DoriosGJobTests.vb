@@ -1,0 +1,120 @@
+''' <summary>DoriosG's jobs, through its FormMain behind the licence gate.</summary>
+Public Class DoriosGJobTests
+    Private ReadOnly F As DoriosG.FormMain = DoriosGApp.Main()
+    Private ReadOnly Chap As DoriosG.FormChap = DForms.FormChap
+
+    Private Sub SelectRow(ByVal Grid As DataGridView, ByVal Row As Integer)
+        Grid.CurrentCell = Grid.Rows(Row - 1).Cells(0)
+        Grid.ClearSelection()
+        Grid.Rows(Row - 1).Cells(0).Selected = True
+    End Sub
+
+    ''' <summary>Opens section Sec of chapter ChapRow in the pattern editor.</summary>
+    Private Function OpenPattern(ByVal ChapRow As Integer, ByVal Sec As Integer) As DoriosG.FormPat
+        Chap.Activate()
+        SelectRow(Chap.DataGridView1, ChapRow)
+        Chap.ChapSelect()
+        SelectRow(DForms.FormSec.DataGridView1, Sec)
+        DForms.FormSec.SecSelect()
+        Return DForms.FormPat
+    End Function
+
+    <Fact>
+    Public Sub AnEmptyChapterRowAsksForItsNameAndCreatesItsFolder()
+        Chap.Activate()
+        SelectRow(Chap.DataGridView1, 5)
+        Answering(Sub() Chap.ChapSelect(), OnDialog:=Sub(D)
+                                                          CType(D, DoriosG.FormInputChapName).Text1.Text = "方程式"
+                                                          CType(D, DoriosG.FormInputChapName).btnOK.PerformClick()
+                                                      End Sub)
+        Assert.Equal("方程式", DoriosG.DoriSub.Chapter(5).Name)
+        Assert.True(Directory.Exists(Path.Combine(Bank, "CHAP3")))
+        Assert.Contains("方程式", ReadSjis(Path.Combine(Bank, "CHAP.NAM")))
+        Assert.True(DForms.FormSec.Visible)
+    End Sub
+
+    <Fact>
+    Public Sub AChapterThatHoldsSectionsIsNotDeleted()
+        Chap.Activate()
+        SelectRow(Chap.DataGridView1, 1)
+        Shown.Clear()
+        Click(F.MenuEdit, F.mnuErase, Answer:=DialogResult.Cancel)
+        Assert.Equal({"第1章  正負の数  は、問題が登録されているため削除できません。"}, Shown)
+        Assert.Equal("正負の数", DoriosG.DoriSub.Chapter(1).Name)
+    End Sub
+
+    <Fact>
+    Public Sub ThePatternEditorShowsEditsAndSavesTheLabelledLines()
+        Dim Pat = OpenPattern(2, 3)
+        Assert.Contains("P01:{a=#:b=#}/x/a/+/x/b/", Pat.Text1.Text)
+        Pat.Text1.Text = Pat.Text1.Text.Replace("P01:{a=#:b=#}/x/a/+/x/b/", "P01:{a=#:b=#}/x/a/-/x/b/") & "P02:{a=#}a+a" & vbCrLf & "A02:[2a]" & vbCrLf
+        Pat.Activate()
+        Click(F.MenuFile, F.mnuSaveFile, Sub(D) CType(D, DoriosG.FormInputSecName).btnOK.PerformClick())
+        Dim Saved = ReadSjis(Path.Combine(Bank, "CHAP2", "PROB3.PAT"))
+        Assert.Contains("{a=#:b=#}/x/a/-/x/b/", Saved)
+        Assert.Contains("{a=#}a+a", Saved)
+        Assert.Contains("分数をふくむ式" & Environment.NewLine & "3,2,1", ReadSjis(Path.Combine(Bank, "CHAP2", "PAT.NAM")))
+        Pat.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ALineWithAWrongLabelIsListedAndNothingIsSaved()
+        Dim Pat = OpenPattern(2, 1)
+        Dim Before = ReadSjis(Path.Combine(Bank, "CHAP2", "PROB1.PAT"))
+        Pat.Text1.Text &= "X99:誤ったラベル" & vbCrLf
+        Pat.Activate()
+        Click(F.MenuFile, F.mnuSaveFile, Sub(D) CType(D, DoriosG.FormInputSecName).btnOK.PerformClick())
+        Assert.True(DForms.FormPatAux.Visible)
+        Assert.Contains("X99:誤ったラベル", DForms.FormPatAux.Text1.Text)
+        Assert.Equal(Before, ReadSjis(Path.Combine(Bank, "CHAP2", "PROB1.PAT")))
+        ' Closing asks to save; the changes are dropped.
+        Answering(Sub() Pat.Close(), OnDialog:=Sub(D) CType(D, DoriosG.FormPatEnd).btnDiscard.PerformClick())
+        Assert.False(Pat.Visible)
+    End Sub
+
+    <Fact>
+    Public Sub ProblemsAreShownOnScreenAndPrinted()
+        Dim Pat = OpenPattern(1, 2)
+        Pat.Activate()
+        Dim Shown1 As DoriosG.FormDisp = Nothing
+        Click(F.MenuExe, F.mnuDisplay, Sub(D)
+                                           Shown1 = CType(D, DoriosG.FormDisp)
+                                           D.Close()
+                                       End Sub)
+        Assert.NotNull(Shown1)
+        Assert.True(DoriosG.DoriSub.UsedY > DoriosG.DoriSub.MarginTop)
+        Dim Before = PdfFiles()
+        Pat.Activate()
+        Click(F.MenuExe, F.mnuPrintOut, Sub(D) CType(D, DoriosG.FormSetPaper).btnPrint.PerformClick())
+        Dim Printed = PrintedPdf(Before).Text
+        Assert.Contains("第1章 正負の数 第2節 [1] 正負の数の減法", Printed)
+        Assert.Contains("(1)", Printed)
+        Assert.Contains("【答え】", Printed)
+        Answering(Sub() Pat.Close(), OnDialog:=Sub(D) CType(D, DoriosG.FormPatEnd).btnDiscard.PerformClick())
+    End Sub
+
+    <Fact>
+    Public Sub TheChapterListIsPrinted()
+        Chap.Activate()
+        Chap.DataGridView1.SelectAll()
+        Dim Before = PdfFiles()
+        Click(F.MenuFile, F.mnuPrintChap, Sub(D) CType(D, DoriosG.FormSetPaper).btnPrint.PerformClick())
+        Dim Printed = PrintedPdf(Before).Text
+        Assert.Contains("1.正負の数", Printed)
+        Assert.Contains("2.文字式", Printed)
+    End Sub
+
+    <Fact>
+    Public Sub DisplaySettingsAreUsedByTheNextScreenPreview()
+        Click(F.MenuTool, F.mnuSetDisplay, Sub(D)
+                                               CType(D, DoriosG.FormSetDisplay).txtWidth.Text = "120"
+                                               CType(D, DoriosG.FormSetDisplay).btnOK.PerformClick()
+                                           End Sub)
+        Assert.Equal(120.0!, DoriosG.DoriSub.DisplayWidth)
+        Dim Pat = OpenPattern(1, 1)
+        Pat.Activate()
+        Click(F.MenuExe, F.mnuDisplay, Sub(D) D.Close())
+        Assert.Equal(CInt(120 * 96 / 25.4), DoriosG.DoriSub.BitMapA.Width)
+        Answering(Sub() Pat.Close(), OnDialog:=Sub(D) CType(D, DoriosG.FormPatEnd).btnDiscard.PerformClick())
+    End Sub
+End Class
