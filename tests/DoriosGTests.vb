@@ -6,12 +6,15 @@ Public Class DoriosGTests
         Dim App As New DoriosG.My.MyApplication
         Dim E As New ApplicationServices.StartupEventArgs(New ObjectModel.ReadOnlyCollection(Of String)(New List(Of String)))
         Dim Startup = GetType(DoriosG.My.MyApplication).GetMethod("MyApplication_Startup", BindingFlags.NonPublic Or BindingFlags.Instance)
+        Dim Windows As Integer = Application.OpenForms.Count
+        Dim Licensed As Boolean = DoriosG.VBAll.UsableA
         Shown.Clear()
         Answering(Sub() Startup.Invoke(App, {App, E}))
+        DoriosG.VBAll.UsableA = Licensed
         Assert.True(E.Cancel)
         Assert.StartsWith("体験版です。", Shown.First())
         Assert.Equal("体験版のため編集できません。", Shown.Last())
-        Assert.Empty(Application.OpenForms.OfType(Of DoriosG.FormMain))
+        Assert.Equal(Windows, Application.OpenForms.Count)
     End Sub
 
     <Fact>
