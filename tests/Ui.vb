@@ -18,11 +18,17 @@ Module Ui
         AddHandler T.Tick, Sub()
                                For Each F As Form In Application.OpenForms.Cast(Of Form).ToList()
                                    If Not F.Modal OrElse Not F.Visible Then Continue For
+                                   ' Mono's Form finalizer lays out the dialog's owner from the
+                                   ' finalizer thread, which fails once the owner's fonts are gone.
+                                   GC.SuppressFinalize(F)
                                    If F.GetType().Name = "MessageBoxForm" Then
                                        Shown.Add(CStr(F.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(F)))
                                        F.DialogResult = Answer
                                        F.Close()
                                    ElseIf Handled.Add(F) Then
+                                       ' A form shown again later is answered again.
+                                       Dim Shown1 As Form = F
+                                       AddHandler F.VisibleChanged, Sub() If Not Shown1.Visible Then Handled.Remove(Shown1)
                                        ' The dialog is handled from its own message loop, so that
                                        ' the boxes it opens are answered too.
                                        If OnDialog Is Nothing Then F.Close() Else F.BeginInvoke(OnDialog, F)
@@ -113,6 +119,11 @@ Module Ui
             OnKeyPress.Invoke(Box, {E})
             If Not E.Handled Then Box.SelectedText = C
         Next
+    End Sub
+
+    ''' <summary>Presses a key on a control, as its KeyDown handlers receive it.</summary>
+    Public Sub PressOn(ByVal C As Control, ByVal Key As Keys)
+        GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(C, {New KeyEventArgs(Key)})
     End Sub
 
     ''' <summary>Presses a shortcut key on a form, as its ProcessCmdKey receives it.</summary>

@@ -1,0 +1,90 @@
+''' <summary>DoriosG's row editing, search, section copying and library jobs.</summary>
+Public Class DoriosGToolTests
+    Private ReadOnly F As DoriosG.FormMain = DoriosGApp.Main()
+    Private ReadOnly Chap As DoriosG.FormChap = DForms.FormChap
+
+    Private Sub SelectRow(ByVal Grid As DataGridView, ByVal Row As Integer)
+        Grid.CurrentCell = Grid.Rows(Row - 1).Cells(0)
+        Grid.ClearSelection()
+        Grid.Rows(Row - 1).Cells(0).Selected = True
+    End Sub
+
+    <Fact>
+    Public Sub CopiedChapterRowsArePastedWithACopyOfTheirFolder()
+        Chap.Activate()
+        SelectRow(Chap.DataGridView1, 2)
+        Click(F.MenuEdit, F.mnuCopy)
+        SelectRow(Chap.DataGridView1, 10)
+        Click(F.MenuEdit, F.mnuPaste)
+        Dim Copy = DoriosG.DoriSub.Chapter(10)
+        Assert.Equal("文字式", Copy.Name)
+        Assert.NotEqual(DoriosG.DoriSub.Chapter(2).FileNo, Copy.FileNo)
+        Assert.True(File.Exists(Path.Combine(Bank, "CHAP" & Copy.FileNo, "PROB2.PAT")))
+    End Sub
+
+    <Fact>
+    Public Sub FindListsTheSectionsWhosePatternsHoldTheWord()
+        Chap.Activate()
+        Chap.DataGridView1.SelectAll()
+        Click(F.MenuEdit, F.mnuFind, Sub(D)
+                                         CType(D, DoriosG.FormFindCond).Combo1.Text = "分配法則"
+                                         CType(D, DoriosG.FormFindCond).btnOK.PerformClick()
+                                     End Sub)
+        Dim Found = DForms.FormFound.DataGridView1
+        ' Section 2 of chapter 2 (and of any copy of that chapter) holds the word.
+        Assert.InRange(DForms.FormFound.N, 1, 2)
+        For I As Integer = 0 To DForms.FormFound.N - 1
+            Assert.Contains("分配法則", String.Join(" ", Found.Rows(I).Cells.Cast(Of DataGridViewCell).Select(Function(C) CStr(C.Value))))
+        Next
+        DForms.FormFound.Close()
+    End Sub
+
+    <Fact>
+    Public Sub SectionsAreCopiedIntoAnotherProblemFolder()
+        Dim Other As String = Path.Combine(NewFolder(), "Problem")
+        Directory.CreateDirectory(Other)
+        Dim Sections As Integer = 0
+        Click(F.MenuTool, F.mnuCopySec, Sub(D)
+                                            Select Case D.GetType().Name
+                                                Case "FormInputFolder"
+                                                    CType(D, DoriosG.FormInputFolder).txtFolderA.Text = Bank
+                                                    CType(D, DoriosG.FormInputFolder).txtFolderB.Text = Other
+                                                    CType(D, DoriosG.FormInputFolder).btnOK.PerformClick()
+                                                Case "FormSelectChap"
+                                                    PressOn(CType(D, DoriosG.FormSelectChap).List1, Keys.Enter)
+                                                Case "FormSelectSec"
+                                                    ' From section 1, to section 2, into section 1.
+                                                    Sections += 1
+                                                    CType(D, DoriosG.FormSelectSec).List1.SelectedIndex = If(Sections = 2, 1, 0)
+                                                    PressOn(CType(D, DoriosG.FormSelectSec).List1, Keys.Enter)
+                                            End Select
+                                        End Sub)
+        Assert.Equal(3, Sections)
+        Assert.Contains("正負の数", ReadSjis(Path.Combine(Other, "CHAP.NAM")))
+        Assert.Equal(ReadSjis(Path.Combine(Bank, "CHAP1", "PROB2.PAT")), ReadSjis(Path.Combine(Other, "CHAP1", "PROB2.PAT")))
+        Assert.Contains("正負の数の減法", ReadSjis(Path.Combine(Other, "CHAP1", "PAT.NAM")))
+        Assert.True(File.Exists(Path.Combine(Bank, "CHAP1", "PROB2.PAT")))
+    End Sub
+
+    <Fact>
+    Public Sub FileNumbersListEachChaptersFolder()
+        Chap.Activate()
+        Dim Rows As New List(Of String)
+        Click(F.MenuTool, F.mnuFileNo, Sub(D)
+                                           Dim Grid = CType(D, DoriosG.FormFileNo).DataGridView1
+                                           Rows.Add(CStr(Grid.Rows(0).Cells(0).Value) & "|" & CStr(Grid.Rows(0).Cells(1).Value))
+                                           D.Close()
+                                       End Sub)
+        Assert.Equal({"正負の数|CHAP1"}, Rows)
+    End Sub
+
+    <Fact>
+    Public Sub TheFormulaLibraryIsEditedAndItsNamesListed()
+        Click(F.MenuFormula, F.mnuEditFormula)
+        Assert.Contains("解の公式", DForms.FormFormula.Text1.Text)
+        Click(F.MenuFormula, F.mnuFormula1)
+        Assert.Contains("解の公式", DForms.FormNameList.List1.Items.Cast(Of Object).Select(Function(O) O.ToString()))
+        Click(F.MenuPicture, F.mnuPicture1)
+        Assert.Contains("Box", DForms.FormNameList.List1.Items.Cast(Of Object).Select(Function(O) O.ToString()))
+    End Sub
+End Class
