@@ -3,12 +3,6 @@ Public Class DoriosGToolTests
     Private ReadOnly F As DoriosG.FormMain = DoriosGApp.Main()
     Private ReadOnly Chap As DoriosG.FormChap = DForms.FormChap
 
-    Private Sub SelectRow(ByVal Grid As DataGridView, ByVal Row As Integer)
-        Grid.CurrentCell = Grid.Rows(Row - 1).Cells(0)
-        Grid.ClearSelection()
-        Grid.Rows(Row - 1).Cells(0).Selected = True
-    End Sub
-
     <Fact>
     Public Sub CopiedChapterRowsArePastedWithACopyOfTheirFolder()
         Chap.Activate()

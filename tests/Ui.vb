@@ -121,6 +121,13 @@ Module Ui
         Next
     End Sub
 
+    ''' <summary>Makes row Row (from 1) of a grid the current and only selected one.</summary>
+    Public Sub SelectRow(ByVal Grid As DataGridView, ByVal Row As Integer)
+        Grid.CurrentCell = Grid.Rows(Row - 1).Cells(0)
+        Grid.ClearSelection()
+        Grid.Rows(Row - 1).Cells(0).Selected = True
+    End Sub
+
     ''' <summary>Presses a key on a control, as its KeyDown handlers receive it.</summary>
     Public Sub PressOn(ByVal C As Control, ByVal Key As Keys)
         GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(C, {New KeyEventArgs(Key)})
