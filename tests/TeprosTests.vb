@@ -64,6 +64,7 @@ Public Class TeprosTests
             Answering(Sub() F.MenuPrint2.PerformClick(), OnDialog:=Sub(D)
                                                                       ' Style 2, "Ｂ４縦２段": B4 paper in two columns.
                                                                       CType(D, Tepros.FormPrintCond).cmbStyleName.SelectedIndex = 1
+                                                                      CType(D, Tepros.FormPrintCond).chkRatio.Checked = False
                                                                       CType(D, Tepros.FormPrintCond).btnPrint.PerformClick()
                                                                   End Sub)
         Finally
