@@ -1,0 +1,44 @@
+''' <summary>DoriosG's pattern editor referring to another section, and changing the folder.</summary>
+Public Class DoriosGPatternTests
+    Private ReadOnly F As DoriosG.FormMain = DoriosGApp.Main()
+
+    <Fact>
+    Public Sub ReferenceShowsTheLabelledPatternsOfAnotherSection()
+        Dim Chap = DForms.FormChap
+        Chap.Activate()
+        SelectRow(Chap.DataGridView1, 1)
+        Chap.ChapSelect()
+        SelectRow(DForms.FormSec.DataGridView1, 1)
+        DForms.FormSec.SecSelect()
+        Dim Pat = DForms.FormPat
+        Pat.Activate()
+        ' Chapter 2, section 2 is chosen in the two pickers.
+        Click(F.MenuFile, F.mnuReferFile, Sub(D)
+                                              Dim List = CType(D, DoriosG.FormSelectChap).List1
+                                              List.SelectedIndex = 1
+                                              PressOn(List, Keys.Enter)
+                                          End Sub)
+        Assert.True(DForms.FormPatAux.Visible)
+        Assert.Contains("P01:{a=#:b=#}a(x+b)", DForms.FormPatAux.Text1.Text)
+        Assert.StartsWith("【参照】 第2章", DForms.FormPatAux.Text)
+        Assert.Contains("P01:{a=#:b=#}-a+b", Pat.Text1.Text)
+        Answering(Sub() Pat.Close(), OnDialog:=Sub(D) CType(D, DoriosG.FormPatEnd).btnDiscard.PerformClick())
+    End Sub
+
+    <Fact>
+    Public Sub ChangeFolderShowsTheChaptersOfAnotherProblemFolder()
+        Dim Other As String = Path.Combine(NewFolder(), "Problem")
+        Directory.CreateDirectory(Other)
+        WriteSjis(Path.Combine(Other, "CHAP.NAM"), "5.03,1,別の章" & vbCrLf & "1,")
+        Try
+            DForms.FormChap.Activate()
+            Click(F.MenuTool, F.mnuChangeFolder, ChoosingFolder(F.FolderBrowserDialog1, Other))
+            Assert.Equal(Other, DoriosG.DoriSub.ProbPath)
+            Assert.Equal("別の章", DForms.FormChap.DataGridView1.Rows(0).Cells(0).Value)
+        Finally
+            DForms.FormChap.Activate()
+            Click(F.MenuTool, F.mnuChangeFolder, ChoosingFolder(F.FolderBrowserDialog1, Bank))
+        End Try
+        Assert.Equal("正負の数", DForms.FormChap.DataGridView1.Rows(0).Cells(0).Value)
+    End Sub
+End Class
