@@ -41,4 +41,32 @@ Public Class DoriosGPatternTests
         End Try
         Assert.Equal("正負の数", DForms.FormChap.DataGridView1.Rows(0).Cells(0).Value)
     End Sub
+
+    <Fact>
+    Public Sub ASectionIsCopiedIntoAnotherChapterWithItsFileAndDeletedAgain()
+        Dim Chap = DForms.FormChap
+        Chap.Activate()
+        SelectRow(Chap.DataGridView1, 2)
+        Chap.ChapSelect()
+        Dim Sec = DForms.FormSec
+        Sec.Activate()
+        SelectRow(Sec.DataGridView1, 1)
+        Click(F.MenuEdit, F.mnuCopy)
+        Chap.Activate()
+        SelectRow(Chap.DataGridView1, 1)
+        Chap.ChapSelect()
+        Sec.Activate()
+        SelectRow(Sec.DataGridView1, 20)
+        Click(F.MenuEdit, F.mnuPaste)
+        Dim Copy = DoriosG.DoriSub.Section(1, 20)
+        Assert.Equal("式の値", Copy.Name)
+        Dim Copied As String = Path.Combine(Bank, "CHAP1", "PROB" & Copy.FileNo & ".PAT")
+        Assert.Equal(ReadSjis(Path.Combine(Bank, "CHAP2", "PROB1.PAT")), ReadSjis(Copied))
+        SelectRow(Sec.DataGridView1, 20)
+        Shown.Clear()
+        Click(F.MenuEdit, F.mnuErase)
+        Assert.Equal({"削除してよろしいですか。"}, Shown)
+        Assert.Equal("", DoriosG.DoriSub.Section(1, 20).Name)
+        Assert.False(File.Exists(Copied))
+    End Sub
 End Class
