@@ -1,4 +1,5 @@
 ''' <summary>DoriosG's jobs, through its FormMain behind the licence gate.</summary>
+<Collection("One user")>
 Public Class DoriosGJobTests
     Private ReadOnly F As DoriosG.FormMain = DoriosGApp.Main()
     Private ReadOnly Chap As DoriosG.FormChap = DForms.FormChap
@@ -7,9 +8,9 @@ Public Class DoriosGJobTests
     Private Function OpenPattern(ByVal ChapRow As Integer, ByVal Sec As Integer) As DoriosG.FormPat
         Chap.Activate()
         SelectRow(Chap.DataGridView1, ChapRow)
-        Chap.ChapSelect()
+        Answering(Sub() Chap.ChapSelect())
         SelectRow(DForms.FormSec.DataGridView1, Sec)
-        DForms.FormSec.SecSelect()
+        Answering(Sub() DForms.FormSec.SecSelect())
         Return DForms.FormPat
     End Function
 
@@ -22,8 +23,8 @@ Public Class DoriosGJobTests
                                                           CType(D, DoriosG.FormInputChapName).btnOK.PerformClick()
                                                       End Sub)
         Assert.Equal("方程式", DoriosG.DoriSub.Chapter(5).Name)
-        Assert.True(Directory.Exists(Path.Combine(Bank, "CHAP3")))
-        Assert.Contains("方程式", ReadSjis(Path.Combine(Bank, "CHAP.NAM")))
+        Assert.True(Directory.Exists(Path.Combine(DBank, "CHAP3")))
+        Assert.Contains("方程式", ReadSjis(Path.Combine(DBank, "CHAP.NAM")))
         Assert.True(DForms.FormSec.Visible)
     End Sub
 
@@ -44,23 +45,23 @@ Public Class DoriosGJobTests
         Pat.Text1.Text = Pat.Text1.Text.Replace("P01:{a=#:b=#}/x/a/+/x/b/", "P01:{a=#:b=#}/x/a/-/x/b/") & "P02:{a=#}a+a" & vbCrLf & "A02:[2a]" & vbCrLf
         Pat.Activate()
         Click(F.MenuFile, F.mnuSaveFile, Sub(D) CType(D, DoriosG.FormInputSecName).btnOK.PerformClick())
-        Dim Saved = ReadSjis(Path.Combine(Bank, "CHAP2", "PROB3.PAT"))
+        Dim Saved = ReadSjis(Path.Combine(DBank, "CHAP2", "PROB3.PAT"))
         Assert.Contains("{a=#:b=#}/x/a/-/x/b/", Saved)
         Assert.Contains("{a=#}a+a", Saved)
-        Assert.Contains("分数をふくむ式" & Environment.NewLine & "3,2,1", ReadSjis(Path.Combine(Bank, "CHAP2", "PAT.NAM")))
+        Assert.Contains("分数をふくむ式" & Environment.NewLine & "3,2,1", ReadSjis(Path.Combine(DBank, "CHAP2", "PAT.NAM")))
         Pat.Close()
     End Sub
 
     <Fact>
     Public Sub ALineWithAWrongLabelIsListedAndNothingIsSaved()
         Dim Pat = OpenPattern(2, 1)
-        Dim Before = ReadSjis(Path.Combine(Bank, "CHAP2", "PROB1.PAT"))
+        Dim Before = ReadSjis(Path.Combine(DBank, "CHAP2", "PROB1.PAT"))
         Pat.Text1.Text &= "X99:誤ったラベル" & vbCrLf
         Pat.Activate()
         Click(F.MenuFile, F.mnuSaveFile, Sub(D) CType(D, DoriosG.FormInputSecName).btnOK.PerformClick())
         Assert.True(DForms.FormPatAux.Visible)
         Assert.Contains("X99:誤ったラベル", DForms.FormPatAux.Text1.Text)
-        Assert.Equal(Before, ReadSjis(Path.Combine(Bank, "CHAP2", "PROB1.PAT")))
+        Assert.Equal(Before, ReadSjis(Path.Combine(DBank, "CHAP2", "PROB1.PAT")))
         ' Closing asks to save; the changes are dropped.
         Answering(Sub() Pat.Close(), OnDialog:=Sub(D) CType(D, DoriosG.FormPatEnd).btnDiscard.PerformClick())
         Assert.False(Pat.Visible)

@@ -1,4 +1,5 @@
 ''' <summary>DoriosG's pattern editor referring to another section, and changing the folder.</summary>
+<Collection("One user")>
 Public Class DoriosGPatternTests
     Private ReadOnly F As DoriosG.FormMain = DoriosGApp.Main()
 
@@ -7,9 +8,9 @@ Public Class DoriosGPatternTests
         Dim Chap = DForms.FormChap
         Chap.Activate()
         SelectRow(Chap.DataGridView1, 1)
-        Chap.ChapSelect()
+        Answering(Sub() Chap.ChapSelect())
         SelectRow(DForms.FormSec.DataGridView1, 1)
-        DForms.FormSec.SecSelect()
+        Answering(Sub() DForms.FormSec.SecSelect())
         Dim Pat = DForms.FormPat
         Pat.Activate()
         ' Chapter 2, section 2 is chosen in the two pickers.
@@ -37,7 +38,7 @@ Public Class DoriosGPatternTests
             Assert.Equal("別の章", DForms.FormChap.DataGridView1.Rows(0).Cells(0).Value)
         Finally
             DForms.FormChap.Activate()
-            Click(F.MenuTool, F.mnuChangeFolder, ChoosingFolder(F.FolderBrowserDialog1, Bank))
+            Click(F.MenuTool, F.mnuChangeFolder, ChoosingFolder(F.FolderBrowserDialog1, DBank))
         End Try
         Assert.Equal("正負の数", DForms.FormChap.DataGridView1.Rows(0).Cells(0).Value)
     End Sub
@@ -47,21 +48,21 @@ Public Class DoriosGPatternTests
         Dim Chap = DForms.FormChap
         Chap.Activate()
         SelectRow(Chap.DataGridView1, 2)
-        Chap.ChapSelect()
+        Answering(Sub() Chap.ChapSelect())
         Dim Sec = DForms.FormSec
         Sec.Activate()
         SelectRow(Sec.DataGridView1, 1)
         Click(F.MenuEdit, F.mnuCopy)
         Chap.Activate()
         SelectRow(Chap.DataGridView1, 1)
-        Chap.ChapSelect()
+        Answering(Sub() Chap.ChapSelect())
         Sec.Activate()
         SelectRow(Sec.DataGridView1, 20)
         Click(F.MenuEdit, F.mnuPaste)
         Dim Copy = DoriosG.DoriSub.Section(1, 20)
         Assert.Equal("式の値", Copy.Name)
-        Dim Copied As String = Path.Combine(Bank, "CHAP1", "PROB" & Copy.FileNo & ".PAT")
-        Assert.Equal(ReadSjis(Path.Combine(Bank, "CHAP2", "PROB1.PAT")), ReadSjis(Copied))
+        Dim Copied As String = Path.Combine(DBank, "CHAP1", "PROB" & Copy.FileNo & ".PAT")
+        Assert.Equal(ReadSjis(Path.Combine(DBank, "CHAP2", "PROB1.PAT")), ReadSjis(Copied))
         SelectRow(Sec.DataGridView1, 20)
         Shown.Clear()
         Click(F.MenuEdit, F.mnuErase)

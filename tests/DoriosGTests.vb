@@ -1,5 +1,6 @@
 Imports System.Reflection
 
+<Collection("One user")>
 Public Class DoriosGTests
     <Fact>
     Public Sub StartRefusesProblemEditingInTheTrialBeforeAnyWindowOpens()
@@ -33,6 +34,8 @@ End Class
 ''' </summary>
 Module DoriosGApp
     Private Started As Boolean
+    ''' <summary>DoriosG's own copy of the problem bank, apart from Tepros's.</summary>
+    Public DBank As String
 
     Public ReadOnly Property DForms As DoriosG.My.MyProject.MyForms
         Get
@@ -43,12 +46,19 @@ Module DoriosGApp
     Public Function Main() As DoriosG.FormMain
         If Not Started Then
             Started = True
-            UseBank()
+            DBank = CopyBank()
             DoriosG.VBAll.UsableA = True
             Answering(Sub() DForms.FormMain.Show())
             ' Wide enough for every menu, as a user would make it.
             DForms.FormMain.Width = 1200
         End If
+        ' Windows that an earlier test left open are closed first, changes dropped.
+        For Each Child As Form In DForms.FormMain.MdiChildren.ToList()
+            If TypeOf Child Is DoriosG.FormPat OrElse TypeOf Child Is DoriosG.FormFound Then
+                Answering(Sub() Child.Close(), OnDialog:=Sub(D) CType(D, DoriosG.FormPatEnd).btnDiscard.PerformClick())
+            End If
+        Next
+        If DForms.FormPatAux.Visible Then DForms.FormPatAux.Close()
         Return DForms.FormMain
     End Function
 End Module

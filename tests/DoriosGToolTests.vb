@@ -1,4 +1,5 @@
 ''' <summary>DoriosG's row editing, search, section copying and library jobs.</summary>
+<Collection("One user")>
 Public Class DoriosGToolTests
     Private ReadOnly F As DoriosG.FormMain = DoriosGApp.Main()
     Private ReadOnly Chap As DoriosG.FormChap = DForms.FormChap
@@ -13,7 +14,7 @@ Public Class DoriosGToolTests
         Dim Copy = DoriosG.DoriSub.Chapter(10)
         Assert.Equal("文字式", Copy.Name)
         Assert.NotEqual(DoriosG.DoriSub.Chapter(2).FileNo, Copy.FileNo)
-        Assert.True(File.Exists(Path.Combine(Bank, "CHAP" & Copy.FileNo, "PROB2.PAT")))
+        Assert.True(File.Exists(Path.Combine(DBank, "CHAP" & Copy.FileNo, "PROB2.PAT")))
     End Sub
 
     <Fact>
@@ -41,7 +42,7 @@ Public Class DoriosGToolTests
         Click(F.MenuTool, F.mnuCopySec, Sub(D)
                                             Select Case D.GetType().Name
                                                 Case "FormInputFolder"
-                                                    CType(D, DoriosG.FormInputFolder).txtFolderA.Text = Bank
+                                                    CType(D, DoriosG.FormInputFolder).txtFolderA.Text = DBank
                                                     CType(D, DoriosG.FormInputFolder).txtFolderB.Text = Other
                                                     CType(D, DoriosG.FormInputFolder).btnOK.PerformClick()
                                                 Case "FormSelectChap"
@@ -55,9 +56,9 @@ Public Class DoriosGToolTests
                                         End Sub)
         Assert.Equal(3, Sections)
         Assert.Contains("正負の数", ReadSjis(Path.Combine(Other, "CHAP.NAM")))
-        Assert.Equal(ReadSjis(Path.Combine(Bank, "CHAP1", "PROB2.PAT")), ReadSjis(Path.Combine(Other, "CHAP1", "PROB2.PAT")))
+        Assert.Equal(ReadSjis(Path.Combine(DBank, "CHAP1", "PROB2.PAT")), ReadSjis(Path.Combine(Other, "CHAP1", "PROB2.PAT")))
         Assert.Contains("正負の数の減法", ReadSjis(Path.Combine(Other, "CHAP1", "PAT.NAM")))
-        Assert.True(File.Exists(Path.Combine(Bank, "CHAP1", "PROB2.PAT")))
+        Assert.True(File.Exists(Path.Combine(DBank, "CHAP1", "PROB2.PAT")))
     End Sub
 
     <Fact>

@@ -1,5 +1,6 @@
 Imports Tepros.DoriSub
 
+<Collection("One user")>
 Public Class ProblemTests
     Private Function Make(ByVal Def As String, ByVal Problem As String, ByVal Answer As String) As String()
         Tepros.DoriEval.SetInit()

@@ -1,3 +1,4 @@
+<Collection("One user")>
 Public Class SetFilesTests
     Private Function OpenForm(ByVal Source As String, ByVal Destination As String) As SetFiles.Form1
         Dim F As New SetFiles.Form1

@@ -1,4 +1,5 @@
 ''' <summary>Tepros's Dorios menu: the problem bank browsed, drawn and added to the text.</summary>
+<Collection("One user")>
 Public Class TeprosDoriosTests
     Private ReadOnly F As Tepros.FormMain = TeprosApp.Main()
     Private ReadOnly Box As TextBox = TForms.FormTepros.Text1

@@ -1,4 +1,5 @@
 ''' <summary>Tepros's Edit menu, its shortcut keys and its right-click menu on the text editor.</summary>
+<Collection("One user")>
 Public Class TeprosEditTests
     Private ReadOnly F As Tepros.FormMain = TeprosApp.Main()
     Private ReadOnly Box As TextBox = TForms.FormTepros.Text1

@@ -1,4 +1,5 @@
 ''' <summary>Tepros's File menu, run as a user runs it.</summary>
+<Collection("One user")>
 Public Class TeprosFileTests
     Private ReadOnly F As Tepros.FormMain = TeprosApp.Main()
     Private ReadOnly Editor As Tepros.FormTepros = TForms.FormTepros

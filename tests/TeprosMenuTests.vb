@@ -1,4 +1,5 @@
 ''' <summary>Tepros's Run, Formula, Picture, Tool, Window and Help menus.</summary>
+<Collection("One user")>
 Public Class TeprosMenuTests
     Private ReadOnly F As Tepros.FormMain = TeprosApp.Main()
 

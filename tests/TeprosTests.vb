@@ -4,6 +4,7 @@
 ''' </summary>
 Module TeprosApp
     Public StartMessages As List(Of String)
+    Public Bank As String
 
     Public ReadOnly Property TForms As Tepros.My.MyProject.MyForms
         Get
@@ -13,7 +14,7 @@ Module TeprosApp
 
     Public Function Main() As Tepros.FormMain
         If StartMessages Is Nothing Then
-            UseBank()
+            Bank = CopyBank()
             Shown.Clear()
             Answering(Sub() TForms.FormMain.Show())
             StartMessages = New List(Of String)(Shown)
@@ -24,6 +25,7 @@ Module TeprosApp
     End Function
 End Module
 
+<Collection("One user")>
 Public Class TeprosTests
     <Fact>
     Public Sub StartsAsATrialUserWithTheEditorAndTheRecordedProblemFolder()

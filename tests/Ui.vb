@@ -1,4 +1,6 @@
 Imports System.Reflection
+'' All test classes share one collection, "One user": they drive the same windows in one
+' process, one after another, in a fixed order.
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
@@ -47,15 +49,12 @@ Module Ui
     ''' <summary>
     ''' A copy of the shipped problem bank, recorded as the problem folder the way SetFiles does.
     ''' </summary>
-    Public Bank As String
-
-    Public Sub UseBank()
-        If Bank Is Nothing Then
-            Bank = Path.Combine(NewFolder(), "Problem")
-            My.Computer.FileSystem.CopyDirectory(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Problem"), Bank)
-        End If
-        SaveSetting("ZalvoLix", "Tepros5", "ProbPath", Bank)
-    End Sub
+    Public Function CopyBank() As String
+        Dim D As String = Path.Combine(NewFolder(), "Problem")
+        My.Computer.FileSystem.CopyDirectory(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Problem"), D)
+        SaveSetting("ZalvoLix", "Tepros5", "ProbPath", D)
+        Return D
+    End Function
 
     ''' <summary>
     ''' Waits for the PDF printer to write a file that was not there before, and gives its text in

@@ -1,6 +1,7 @@
 ''' <summary>
 ''' Help > latest version and the startup notice, against the stand-in update server.
 ''' </summary>
+<Collection("One user")>
 Public Class UpdateCheckTests
     Private ReadOnly Port As Integer = New Uri(Environment.GetEnvironmentVariable("http_proxy")).Port
     Private ReadOnly Served As String = Path.Combine(NewFolder(), "VerUp", "Tepros5")
