@@ -144,6 +144,8 @@ Label20:
             FormFound.Activate()
         Else
             MsgBox("検索文字列が見つかりません。", MsgBoxStyle.Exclamation, LabelCaption)
+            ' Mono does not close a disabled form.
+            FormFound.Enabled = True
             FormFound.Close()
         End If
     End Sub

@@ -92,7 +92,7 @@ Friend Class FormMain
         mnuInsert.Enabled = FormNo = cFormChap Or FormNo = cFormSec Or FormNo = cFormPat
         mnuDelete.Enabled = mnuInsert.Enabled
         mnuSwap.Enabled = FormNo = cFormPat
-        mnuFind.Enabled = mnuInsert.Enabled Or FormNo = cFormFormula Or FormNo = cFormPicLib
+        mnuFind.Enabled = mnuInsert.Enabled Or FormNo = cFormFormula Or FormNo = cFormPicLib Or FormNo = cFormFound
         mnuReplace.Enabled = mnuFind.Enabled
         mnuRename.Enabled = FormNo = cFormChap Or FormNo = cFormSec
     End Sub
@@ -213,6 +213,9 @@ Friend Class FormMain
                     PatForm.DoPat(CmdNo)
                 Case cFormFormula, cFormPicLib
                     DoEdit(CmdNo)
+                Case cFormFound
+                    ' Its MenuEdit finds with 1 and replaces with 2, over the listed sections.
+                    If CmdNo > 12 Then FormFound.MenuEdit(CmdNo - 12)
             End Select
         Catch ex As Exception
             SystemError(ex)
