@@ -4,16 +4,6 @@ Public Class DoriosGJobTests
     Private ReadOnly F As DoriosG.FormMain = DoriosGApp.Main()
     Private ReadOnly Chap As DoriosG.FormChap = DForms.FormChap
 
-    ''' <summary>Opens section Sec of chapter ChapRow in the pattern editor.</summary>
-    Private Function OpenPattern(ByVal ChapRow As Integer, ByVal Sec As Integer) As DoriosG.FormPat
-        Chap.Activate()
-        SelectRow(Chap.DataGridView1, ChapRow)
-        Answering(Sub() Chap.ChapSelect())
-        SelectRow(DForms.FormSec.DataGridView1, Sec)
-        Answering(Sub() DForms.FormSec.SecSelect())
-        Return DForms.FormPat
-    End Function
-
     <Fact>
     Public Sub AnEmptyChapterRowAsksForItsNameAndCreatesItsFolder()
         Chap.Activate()

@@ -70,4 +70,67 @@ Public Class DoriosGPatternTests
         Assert.Equal("", DoriosG.DoriSub.Section(1, 20).Name)
         Assert.False(File.Exists(Copied))
     End Sub
+
+    <Fact>
+    Public Sub TypingAndReplacingAreUndoneAndRedone()
+        Dim Pat = OpenPattern(1, 3)
+        Pat.Activate()
+        Dim Original As String = Pat.Text1.Text
+        Pat.Text1.SelectionStart = Original.IndexOf("(+b)") + 4
+        TypeText(Pat.Text1, "+1")
+        Dim Typed As String = Pat.Text1.Text
+        Assert.Contains("P01:{a=#:b=#}(-a)*(+b)+1" & vbCrLf, Typed)
+        Click(F.MenuEdit, F.mnuUnDo)
+        Assert.Equal(Original, Pat.Text1.Text)
+        Click(F.MenuEdit, F.mnuReDo)
+        Assert.Equal(Typed, Pat.Text1.Text)
+        ' Replacing every match from the top, several in one line, with a longer word.
+        Pat.Text1.Select(0, 0)
+        Click(F.MenuEdit, F.mnuReplace)
+        Dim R = DForms.FormReplace
+        R.cmbBefore.Text = "a"
+        R.cmbAfter.Text = "aa"
+        Answering(Sub() R.btnAllReplace.PerformClick())
+        Dim Replaced As String = Pat.Text1.Text
+        Assert.Contains("P01:{aa=#:b=#}(-aa)*(+b)+1" & vbCrLf, Replaced)
+        Assert.Contains("A01:[-aa*b]" & vbCrLf, Replaced)
+        Pat.Activate()
+        Click(F.MenuEdit, F.mnuUnDo)
+        Assert.Equal(Typed, Pat.Text1.Text)
+        Click(F.MenuEdit, F.mnuReDo)
+        Assert.Equal(Replaced, Pat.Text1.Text)
+        ' Find selects the next match.
+        Pat.Text1.Select(0, 0)
+        R.cmbBefore.Text = "(-aa)"
+        Answering(Sub() R.btnNext.PerformClick())
+        Assert.Equal(Replaced.IndexOf("(-aa)"), Pat.Text1.SelectionStart)
+        R.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ProblemsAreShiftedAndSwappedAndUndone()
+        Dim Pat = OpenPattern(1, 3)
+        Pat.Activate()
+        Dim Original As String = Pat.Text1.Text
+        Dim Line = Function(Label As String) Original.Split({vbCrLf}, StringSplitOptions.None).First(Function(L) L.StartsWith(Label)).Substring(4)
+        Dim Problem1 As String = Line("P01:"), Problem2 As String = Line("P02:")
+        ' Each job ticks its problems, then the lines that must and must not be there are checked.
+        Dim Jobs = {(F.mnuInsert, {1}, "P02:" & Problem1, "P01:{"),
+                    (F.mnuDelete, {1}, "P01:" & Problem2, "P02:" & Problem2),
+                    (F.mnuSwap, {1, 2}, "P01:" & Problem2, "P02:" & Problem2)}
+        For Each Job In Jobs
+            Click(F.MenuEdit, Job.Item1, Sub(D)
+                                             Dim Pick = CType(D, DoriosG.FormSelectPNo)
+                                             For Each N In Job.Item2
+                                                 ' A click sets CheckState; under Mono, setting Checked raises no CheckStateChanged.
+                                                 CType(Pick.Controls("chkP" & N.ToString("00")), CheckBox).CheckState = CheckState.Checked
+                                             Next
+                                             Pick.btnOK.PerformClick()
+                                         End Sub)
+            Assert.Contains(Job.Item3 & vbCrLf, Pat.Text1.Text)
+            Assert.DoesNotContain(Job.Item4, Pat.Text1.Text)
+            Click(F.MenuEdit, F.mnuUnDo)
+            Assert.Equal(Original, Pat.Text1.Text)
+        Next
+    End Sub
 End Class

@@ -61,4 +61,15 @@ Module DoriosGApp
         If DForms.FormPatAux.Visible Then DForms.FormPatAux.Close()
         Return DForms.FormMain
     End Function
+
+    ''' <summary>Opens section Sec of chapter ChapRow in the pattern editor.</summary>
+    Public Function OpenPattern(ByVal ChapRow As Integer, ByVal Sec As Integer) As DoriosG.FormPat
+        Dim Chap = DForms.FormChap
+        Chap.Activate()
+        SelectRow(Chap.DataGridView1, ChapRow)
+        Answering(Sub() Chap.ChapSelect())
+        SelectRow(DForms.FormSec.DataGridView1, Sec)
+        Answering(Sub() DForms.FormSec.SecSelect())
+        Return DForms.FormPat
+    End Function
 End Module

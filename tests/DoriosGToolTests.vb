@@ -82,4 +82,38 @@ Public Class DoriosGToolTests
         Click(F.MenuPicture, F.mnuPicture1)
         Assert.Contains("Box", DForms.FormNameList.List1.Items.Cast(Of Object).Select(Function(O) O.ToString()))
     End Sub
+
+    <Fact>
+    Public Sub NameListsShowDuplicateUndefinedAndUnusedNames()
+        Dim Other As String = Path.Combine(NewFolder(), "Problem")
+        Directory.CreateDirectory(Path.Combine(Other, "CHAP1"))
+        Const Head As String = ";ProjectName=Dorios" & vbCrLf & ";FileVersion=5.03" & vbCrLf
+        WriteSjis(Path.Combine(Other, "CHAP.NAM"), "5.03,1,章" & vbCrLf & "1,")
+        WriteSjis(Path.Combine(Other, "CHAP1", "PAT.NAM"), "5.03,1,節" & vbCrLf & "1,1,1")
+        WriteSjis(Path.Combine(Other, "CHAP1", "PROB1.PAT"), "5.03" & vbCrLf & "#=1" & vbCrLf & "&計算&" & vbCrLf & "{a=#}x;F 解の公式$+;F 未定義$\円(a)\三角(a)" & vbCrLf)
+        WriteSjis(Path.Combine(Other, "Formula.txt"), Head & "解の公式" & vbCrLf & "x=1" & vbCrLf & "解の公式" & vbCrLf & "x=2" & vbCrLf & "使わない公式" & vbCrLf & "y=0" & vbCrLf)
+        Dim Sub1 As String = "(r)" & vbCrLf & "Line(0,0)-(r,r)" & vbCrLf & "EndSub" & vbCrLf
+        WriteSjis(Path.Combine(Other, "Picture.txt"), Head & "Sub 円" & Sub1 & "Sub 円" & Sub1 & "Sub 四角" & Sub1)
+        Dim Lists As New List(Of String)
+        Dim Listed As Action(Of Form) = Sub(D)
+                                            Lists.Add(String.Join(",", CType(D, DoriosG.FormNameList).List1.Items.Cast(Of Object)))
+                                            D.Close()
+                                        End Sub
+        Try
+            DForms.FormChap.Activate()
+            Click(F.MenuTool, F.mnuChangeFolder, ChoosingFolder(F.FolderBrowserDialog1, Other))
+            For Each Item In {F.mnuFormula2, F.mnuFormula3, F.mnuFormula4}
+                Click(F.MenuFormula, Item, Listed)
+            Next
+            For Each Item In {F.mnuPicture2, F.mnuPicture3, F.mnuPicture4}
+                Click(F.MenuPicture, Item, Listed)
+            Next
+        Finally
+            DForms.FormChap.Activate()
+            Click(F.MenuTool, F.mnuChangeFolder, ChoosingFolder(F.FolderBrowserDialog1, DBank))
+        End Try
+        ' A name defined twice counts its first definition only, so the second is unused.
+        Assert.Equal({"解の公式,（以上1個）", "未定義,（以上1個）", "解の公式,使わない公式,（以上2個）",
+                      "円,（以上1個）", "三角,（以上1個）", "円,四角,（以上2個）"}, Lists)
+    End Sub
 End Class
