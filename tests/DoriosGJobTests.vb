@@ -13,7 +13,7 @@ Public Class DoriosGJobTests
                                                           CType(D, DoriosG.FormInputChapName).btnOK.PerformClick()
                                                       End Sub)
         Assert.Equal("方程式", DoriosG.DoriSub.Chapter(5).Name)
-        Assert.True(Directory.Exists(Path.Combine(DBank, "CHAP3")))
+        Assert.True(Directory.Exists(Path.Combine(DBank, "CHAP" & DoriosG.DoriSub.Chapter(5).FileNo)))
         Assert.Contains("方程式", ReadSjis(Path.Combine(DBank, "CHAP.NAM")))
         Assert.True(DForms.FormSec.Visible)
     End Sub
@@ -101,5 +101,90 @@ Public Class DoriosGJobTests
         Click(F.MenuExe, F.mnuDisplay, Sub(D) D.Close())
         Assert.Equal(CInt(120 * 96 / 25.4), DoriosG.DoriSub.BitMapA.Width)
         Answering(Sub() Pat.Close(), OnDialog:=Sub(D) CType(D, DoriosG.FormPatEnd).btnDiscard.PerformClick())
+    End Sub
+
+    <Fact>
+    Public Sub ANewSectionIsNamedAndItsPatternsSavedInANewFile()
+        Chap.Activate()
+        SelectRow(Chap.DataGridView1, 1)
+        Answering(Sub() Chap.ChapSelect())
+        Dim Sec = DForms.FormSec
+        SelectRow(Sec.DataGridView1, 30)
+        Dim Naming As Action(Of Form) = Sub(D)
+                                            CType(D, DoriosG.FormInputSecName).Text1.Text = "新しい節"
+                                            CType(D, DoriosG.FormInputSecName).btnOK.PerformClick()
+                                        End Sub
+        Answering(Sub() Sec.SecSelect(), OnDialog:=Naming)
+        Dim Pat = DForms.FormPat
+        Assert.Equal("", Pat.Text1.Text)
+        Pat.Text1.Text = "P01:{a=#}a+1" & vbCrLf & "A01:[a+1]" & vbCrLf
+        Pat.Activate()
+        Click(F.MenuFile, F.mnuSaveFile, Naming)
+        Dim Made = DoriosG.DoriSub.Section(1, 30)
+        Assert.Equal("新しい節", Made.Name)
+        Assert.Contains("{a=#}a+1", ReadSjis(Path.Combine(DBank, "CHAP1", "PROB" & Made.FileNo & ".PAT")))
+        Assert.Contains("新しい節", ReadSjis(Path.Combine(DBank, "CHAP1", "PAT.NAM")))
+        Assert.Contains("新しい節", CStr(Sec.DataGridView1.Rows(29).Cells(0).Value))
+        Pat.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ChapterRowsAreMovedAndAnEmptyChapterIsDeletedWithItsFolder()
+        Chap.Activate()
+        For Each Row In {2, 2}
+            SelectRow(Chap.DataGridView1, Row)
+            Click(F.MenuEdit, F.mnuCut)
+            SelectRow(Chap.DataGridView1, 1)
+            Click(F.MenuEdit, F.mnuPaste)
+            ' The chapter keeps its folder.
+            Assert.Equal(If(DoriosG.DoriSub.Chapter(1).Name = "文字式", 2, 1), DoriosG.DoriSub.Chapter(1).FileNo)
+        Next
+        Assert.Equal("正負の数", DoriosG.DoriSub.Chapter(1).Name)
+        Assert.Equal("文字式", DoriosG.DoriSub.Chapter(2).Name)
+        SelectRow(Chap.DataGridView1, 40)
+        Answering(Sub() Chap.ChapSelect(), OnDialog:=Sub(D)
+                                                          CType(D, DoriosG.FormInputChapName).Text1.Text = "空の章"
+                                                          CType(D, DoriosG.FormInputChapName).btnOK.PerformClick()
+                                                      End Sub)
+        Dim Folder As String = Path.Combine(DBank, "CHAP" & DoriosG.DoriSub.Chapter(40).FileNo)
+        Assert.True(Directory.Exists(Folder))
+        Chap.Activate()
+        SelectRow(Chap.DataGridView1, 40)
+        Click(F.MenuEdit, F.mnuErase)
+        Assert.Equal("", DoriosG.DoriSub.Chapter(40).Name)
+        Assert.False(Directory.Exists(Folder))
+    End Sub
+
+    <Fact>
+    Public Sub SectionsPatternsAndProblemsOfTheSelectedRowsArePrinted()
+        ' From the chapter list for chapter 2, then from its section list for section 2.
+        Dim Lists As Form() = {Chap, DForms.FormSec}
+        Dim Printed As New List(Of String)
+        For Each List In Lists
+            List.Activate()
+            If List Is Chap Then
+                SelectRow(Chap.DataGridView1, 2)
+                Answering(Sub() Chap.ChapSelect())
+                Chap.Activate()
+            Else
+                SelectRow(DForms.FormSec.DataGridView1, 2)
+            End If
+            For Each Item In {F.mnuPrintSec, F.mnuPrintPat, F.mnuPrintPro}
+                Dim Before = PdfFiles()
+                Click(F.MenuFile, Item, Sub(D) CType(D, DoriosG.FormSetPaper).btnPrint.PerformClick())
+                Printed.Add(PrintedPdf(Before).Text)
+            Next
+        Next
+        ' The PDF's text loses some digits, so words are checked.
+        Assert.All(Printed.Take(2), Sub(T) Assert.Contains("文字式", T))
+        Assert.All(Printed.Take(2), Sub(T) Assert.Contains("式の値", T))
+        Assert.All(Printed.Take(2), Sub(T) Assert.Contains("分配法則", T))
+        Assert.Contains("{a=#:b=#}a(x+b)", Printed(1))
+        Assert.Contains("【答え】", Printed(2))
+        ' The section list prints the chosen section only.
+        Assert.All(Printed.Skip(3), Sub(T) Assert.Contains("分配法則", T))
+        Assert.All(Printed.Skip(3), Sub(T) Assert.DoesNotContain("式の値", T))
+        Assert.Contains("{a=#:b=#}a(x+b)", Printed(4))
+        Assert.Contains("【答え】", Printed(5))
     End Sub
 End Class
