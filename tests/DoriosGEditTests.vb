@@ -8,7 +8,7 @@ Public Class DoriosGEditTests
     Private Function OpenChapter(ByVal ChapRow As Integer) As DoriosG.FormSec
         Chap.Activate()
         SelectRow(Chap.DataGridView1, ChapRow)
-        Answering(Sub() Chap.ChapSelect())
+        Answering(Sub() PressOn(Chap.DataGridView1, Keys.Enter))
         DForms.FormSec.Activate()
         Return DForms.FormSec
     End Function
