@@ -129,4 +129,68 @@ Public Class TeprosMenuTests
         Assert.StartsWith("テプロス【体験ユーザー様】", F.Text)
         Assert.True(F.mnuHelpResist.Available)
     End Sub
+
+    <Fact>
+    Public Sub ProblemEditingStartsDoriosGAndReloadsTheChaptersWhenItEnds()
+        Dim ChapFile As String = Path.Combine(Bank, "CHAP.NAM")
+        Dim Before As String = ReadSjis(ChapFile)
+        Dim Started As String = Nothing
+        ' While Tepros waits, DoriosG renames chapter 1 as its user would; then it ends.
+        Dim Editor = Threading.Tasks.Task.Run(Sub()
+                                                  For I As Integer = 1 To 600
+                                                      For Each Pid In Directory.GetDirectories("/proc").Select(Function(D) Path.GetFileName(D)).Where(Function(D) D.All(AddressOf Char.IsDigit))
+                                                          Dim CommandLine As String = ""
+                                                          Try
+                                                              CommandLine = File.ReadAllText("/proc/" & Pid & "/cmdline").Replace(ChrW(0), " ")
+                                                          Catch ex As IOException
+                                                          End Try
+                                                          If CommandLine.Contains("DoriosG.exe") Then
+                                                              Started = CommandLine
+                                                              WriteSjis(ChapFile, Before.Replace("正負の数", "正の数と負の数"))
+                                                              Process.GetProcessById(CInt(Pid)).Kill()
+                                                              Exit Sub
+                                                          End If
+                                                      Next
+                                                      Threading.Thread.Sleep(100)
+                                                  Next
+                                              End Sub)
+        ' The test's own call makes the user a licensed one.
+        Tepros.VBAll.UsableA = True
+        Try
+            Click(F.MenuTool, F.MenuToolPro)
+        Finally
+            Tepros.VBAll.UsableA = False
+            Editor.Wait()
+            WriteSjis(ChapFile, Before)
+        End Try
+        Assert.Contains(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "DoriosG.exe"), Started)
+        Assert.Equal("正の数と負の数", Tepros.DoriSub.Chapter(1).Name)
+    End Sub
+
+    <Fact>
+    Public Sub RemovingTheRegistrationNeedsTheNumberAndMakesATrialUser()
+        ' Behind the licence check: the test's own calls make a registered user.
+        Tepros.VBAll.RightUserF = True
+        Tepros.VBAll.UsableA = True
+        Tepros.VBAll.UserName = "山田太郎"
+        SaveSetting("ZalvoLix\Tepros5", "FormProduct", "UN", "山田太郎")
+        Dim Typing = Function(Answer As String) As Action(Of Form)
+                         Return Sub(D)
+                                    D.Controls.OfType(Of TextBox)().First().Text = Answer
+                                    CType(D.AcceptButton, Button).PerformClick()
+                                End Sub
+                     End Function
+        Shown.Clear()
+        Click(F.MenuHelp, F.mnuHelpRemove, Typing("1234"))
+        Assert.True(Tepros.VBAll.UsableA)
+        Assert.Empty(Shown)
+        Click(F.MenuHelp, F.mnuHelpRemove, Typing("9999"))
+        Assert.Equal({"製品の登録を取り消しました。"}, Shown)
+        Assert.False(Tepros.VBAll.UsableA)
+        Assert.False(Tepros.VBAll.RightUserF)
+        Assert.Equal("", GetSetting("ZalvoLix\Tepros5", "FormProduct", "UN"))
+        Assert.StartsWith("テプロス【体験ユーザー様】", F.Text)
+        Assert.True(F.mnuHelpResist.Available)
+        Assert.False(F.mnuHelpRemove.Available)
+    End Sub
 End Class
