@@ -70,6 +70,46 @@ Public Class TeprosMenuTests
     End Sub
 
     <Fact>
+    Public Sub PrintStylesAreReorderedRenamedDeletedAndAddedThenSaved()
+        Click(F.MenuExe, F.MenuPrint2, Sub(D)
+                                           If TypeOf D Is Tepros.FormPrintCond Then
+                                               CType(D, Tepros.FormPrintCond).btnStyleName.PerformClick()
+                                               CType(D, Tepros.FormPrintCond).btnSave.PerformClick()
+                                               D.Close()
+                                               Return
+                                           End If
+                                           Dim Names = CType(D, Tepros.FormPrintStyleName)
+                                           Dim Grid = Names.DataGridView1
+                                           Dim Rename = Sub(Row As Integer, Name As String)
+                                                            SelectRow(Grid, Row)
+                                                            PressOn(Grid, Keys.Enter)
+                                                            Names.Text1.Text = Name
+                                                            PressOn(Names.Text1, Keys.Enter)
+                                                        End Sub
+                                           ' Style 5 moves below style 6, is renamed, and style 6 is
+                                           ' deleted; a new style is named in the first empty row.
+                                           SelectRow(Grid, 5)
+                                           Names.pumCut.PerformClick()
+                                           SelectRow(Grid, 6)
+                                           Names.pumPaste.PerformClick()
+                                           Rename(6, "Ａ４縦１段改")
+                                           SelectRow(Grid, 5)
+                                           Names.pumDelete.PerformClick()
+                                           Rename(6, "自作スタイル")
+                                           D.Close()
+                                       End Sub)
+        Dim Expected = {"Ｂ４縦１段", "Ｂ４縦２段", "Ｂ５縦１段", "Ｂ５縦２段", "Ａ４縦１段改", "自作スタイル"}
+        Assert.Equal(6, Tepros.Tepro.NPaperStyle)
+        Assert.Equal(Expected, Enumerable.Range(1, 6).Select(Function(I) Tepros.Tepro.PStyle(I).PrintStyleName))
+        Dim Saved = ReadSjis(Path.Combine(Tepros.VBAll.LocalAppDataPath, "PrintStyle.dat"))
+        Dim Positions = Expected.Select(Function(N) Saved.IndexOf("," & N & Environment.NewLine)).ToArray()
+        Assert.DoesNotContain(-1, Positions)
+        Assert.Equal(Positions.OrderBy(Function(P) P), Positions)
+        ' The first style, shown after the list changed, keeps its own single column.
+        Assert.Contains("Ｂ４縦１段" & Environment.NewLine & "B4,False,15,15,15,15,1,", Saved)
+    End Sub
+
+    <Fact>
     Public Sub FormulaAndPictureLibrariesAreEditedSavedAndTheirNamesListed()
         Click(F.MenuFormula, F.mnuEditFormula)
         Dim Formula = TForms.FormFormula

@@ -223,16 +223,21 @@ Friend Class FormPrintCond
         Dim f As Form
         Dim i As Integer
 
+        ' The shown settings are kept in their style before the list changes.
+        GetPaperStyle()
         f = New FormPrintStyleName
         f.ShowDialog()
-        ' The style list may have changed, so the selection goes back to the first style.
+        ' The style list may have changed, so the selection goes back to the first style, whose
+        ' settings are shown without writing the old ones into it.
         PSNo = 1
+        LoadF = False
 
         cmbStyleName.Items.Clear()
         For i = 1 To NPaperStyle
             cmbStyleName.Items.Add(PStyle(i).PrintStyleName)
         Next
         cmbStyleName.SelectedIndex = (PSNo - 1)
+        LoadF = True
 
     End Sub
     Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
