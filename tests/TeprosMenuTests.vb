@@ -31,6 +31,62 @@ Public Class TeprosMenuTests
         Assert.DoesNotContain("ヒントA", Printed)
     End Sub
 
+    ''' <summary>Prints the editor's text to the PDF printer as a licensed user, with the options set by Choose.</summary>
+    Private Function PrintText(ByVal Choose As Action(Of Tepros.FormPrintCond)) As String
+        Dim Before = PdfFiles()
+        Tepros.VBAll.UsableA = True
+        TForms.FormPrintCond = Nothing
+        Try
+            Click(F.MenuExe, F.MenuPrint2, Sub(D)
+                                               Dim Cond = CType(D, Tepros.FormPrintCond)
+                                               Cond.chkRatio.Checked = False
+                                               Choose(Cond)
+                                               Cond.btnPrint.PerformClick()
+                                           End Sub)
+        Finally
+            Tepros.VBAll.UsableA = False
+        End Try
+        Return PrintedPdf(Before).Text
+    End Function
+
+    <Fact>
+    Public Sub SortingPrintsAnswersBeforeSolutionsAndNumberingStartsWhereSet()
+        TForms.FormTepros.Activate()
+        TForms.FormTepros.Text1.Text = ";P ■=5 問題C" & vbCrLf & ";S 【解答】解答C" & vbCrLf & ";A 【答え】答えC" & vbCrLf & ";P ■問題E" & vbCrLf & ";S 【解答】解答E"
+        Dim Printed = PrintText(Sub(Cond)
+                                    For Each Box In {Cond.chkPro, Cond.chkAns, Cond.chkSol, Cond.chkProNo, Cond.chkSort}
+                                        Box.Checked = True
+                                    Next
+                                End Sub)
+        Dim Order = {"5．問題C", "【答え】答えC", "【解答】解答C", "6．問題E", "【解答】解答E"}.Select(Function(W) Printed.IndexOf(W)).ToArray()
+        Assert.DoesNotContain(-1, Order)
+        Assert.Equal(Order.OrderBy(Function(I) I), Order)
+    End Sub
+
+    <Fact>
+    Public Sub ADefTextGetsNewProblemsOnlyWhenChangedOrAsked()
+        TForms.FormTepros.Activate()
+        TForms.FormTepros.Text1.Text = "DEF:#=123456789" & vbCrLf & "PRO:&次の計算をしなさい。&" & vbCrLf &
+            "P01:{a=#:b=#:c=#}a+b+c" & vbCrLf & "A01:[a+b+c]" & vbCrLf & "P02:{a=#:b=#:c=#}a*b+c" & vbCrLf & "A02:[a*b+c]"
+        Dim Ticked As New List(Of Boolean)
+        Dim Printed As New List(Of String)
+        For Each Ask In {False, False, True}
+            Printed.Add(PrintText(Sub(Cond)
+                                      Ticked.Add(Cond.chkNewPro.Checked)
+                                      Cond.chkPro.Checked = True
+                                      Cond.chkAns.Checked = True
+                                      ' A click sets CheckState; under Mono, setting Checked raises no CheckStateChanged.
+                                      If Ask Then Cond.chkNewPro.CheckState = CheckState.Checked
+                                  End Sub))
+        Next
+        ' New problems are offered for the changed text only.
+        Assert.Equal({True, False, False}, Ticked)
+        Assert.Contains("次の計算をしなさい。", Printed(0))
+        Assert.DoesNotContain("{a=#", Printed(0))
+        Assert.Equal(Printed(0), Printed(1))
+        Assert.NotEqual(Printed(0), Printed(2))
+    End Sub
+
     <Fact>
     Public Sub PrintIsDisabledInTheTrialWhileThePreviewRuns()
         TForms.FormTepros.Activate()
@@ -175,7 +231,7 @@ Public Class TeprosMenuTests
         Dim ChapFile As String = Path.Combine(Bank, "CHAP.NAM")
         Dim Before As String = ReadSjis(ChapFile)
         Dim Started As String = Nothing
-        ' While Tepros waits, DoriosG renames chapter 1 as its user would; then it ends.
+        ' While Tepros waits, DoriosG adds chapter 3 as its user would; then it ends.
         Dim Editor = Threading.Tasks.Task.Run(Sub()
                                                   For I As Integer = 1 To 600
                                                       For Each Pid In Directory.GetDirectories("/proc").Select(Function(D) Path.GetFileName(D)).Where(Function(D) D.All(AddressOf Char.IsDigit))
@@ -186,7 +242,7 @@ Public Class TeprosMenuTests
                                                           End Try
                                                           If CommandLine.Contains("DoriosG.exe") Then
                                                               Started = CommandLine
-                                                              WriteSjis(ChapFile, Before.Replace("正負の数", "正の数と負の数"))
+                                                              WriteSjis(ChapFile, Before.Replace(vbCrLf & "2," & vbCrLf & "0,", vbCrLf & "2,方程式" & vbCrLf & "3,"))
                                                               Process.GetProcessById(CInt(Pid)).Kill()
                                                               Exit Sub
                                                           End If
@@ -204,7 +260,8 @@ Public Class TeprosMenuTests
             WriteSjis(ChapFile, Before)
         End Try
         Assert.Contains(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "DoriosG.exe"), Started)
-        Assert.Equal("正の数と負の数", Tepros.DoriSub.Chapter(1).Name)
+        Assert.Equal("方程式", Tepros.DoriSub.Chapter(3).Name)
+        Assert.Equal("正負の数", Tepros.DoriSub.Chapter(1).Name)
     End Sub
 
     <Fact>
