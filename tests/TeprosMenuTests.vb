@@ -290,4 +290,14 @@ Public Class TeprosMenuTests
         Assert.True(F.mnuHelpResist.Available)
         Assert.False(F.mnuHelpRemove.Available)
     End Sub
+
+    <Fact>
+    Public Sub TheUpdateCheckAtStartIsToggledAndRemembered()
+        Dim Was As Boolean = F.mnuHelpStartVerUp.Checked
+        For Each Expected In {Not Was, Was}
+            Click(F.MenuHelp, F.mnuHelpStartVerUp)
+            Assert.Equal(Expected, F.mnuHelpStartVerUp.Checked)
+            Assert.Equal(CStr(Expected), GetSetting(Tepros.VBAll.ProjectSubFolder, "VerUp", "StartVerUpF"))
+        Next
+    End Sub
 End Class
