@@ -7,31 +7,23 @@ Public Class TeprosMenuTests
     Public Sub PrintNumbersProblemsAndPrintsTheChosenPartsWithHeaderAndFooterInRatioMode()
         TForms.FormTepros.Activate()
         TForms.FormTepros.Text1.Text = ";T 小テスト" & vbCrLf & ";P ■問題A" & vbCrLf & ";A 【答え】答えA" & vbCrLf & ";H 【ヒント】ヒントA" & vbCrLf & ";R 1" & vbCrLf & ";P ■問題B" & vbCrLf & ";A 【答え】答えB" & vbCrLf & ";R 2" & vbCrLf & ";B 終わり"
-        Dim Before = PdfFiles()
-        ' The test's own call makes the user a licensed one; the print window is made anew.
-        Tepros.VBAll.UsableA = True
-        TForms.FormPrintCond = Nothing
-        Try
-            Click(F.MenuExe, F.MenuPrint2, Sub(D)
-                                               Dim Cond = CType(D, Tepros.FormPrintCond)
-                                               Cond.chkPro.Checked = True
-                                               Cond.chkAns.Checked = True
-                                               Cond.chkHint.Checked = False
-                                               Cond.chkRatio.Checked = True
-                                               Cond.chkProNo.Checked = True
-                                               Cond.btnPrint.PerformClick()
-                                           End Sub)
-        Finally
-            Tepros.VBAll.UsableA = False
-        End Try
-        Dim Printed = PrintedPdf(Before).Text
+        Dim Printed = PrintText(Sub(Cond)
+                                    Cond.chkPro.Checked = True
+                                    Cond.chkAns.Checked = True
+                                    Cond.chkHint.Checked = False
+                                    Cond.chkRatio.Checked = True
+                                    Cond.chkProNo.Checked = True
+                                End Sub)
         Dim Order = {"小テスト", "1．問題A", "【答え】答えA", "2．問題B", "【答え】答えB", "終わり"}.Select(Function(W) Printed.IndexOf(W)).ToArray()
         Assert.DoesNotContain(-1, Order)
         Assert.Equal(Order.OrderBy(Function(I) I), Order)
         Assert.DoesNotContain("ヒントA", Printed)
     End Sub
 
-    ''' <summary>Prints the editor's text to the PDF printer as a licensed user, with the options set by Choose.</summary>
+    ''' <summary>
+    ''' Prints the editor's text to the PDF printer with the options set by Choose. The test's own
+    ''' call makes the user a licensed one; the print window is made anew.
+    ''' </summary>
     Private Function PrintText(ByVal Choose As Action(Of Tepros.FormPrintCond)) As String
         Dim Before = PdfFiles()
         Tepros.VBAll.UsableA = True
