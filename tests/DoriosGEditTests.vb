@@ -4,15 +4,6 @@ Public Class DoriosGEditTests
     Private ReadOnly F As DoriosG.FormMain = DoriosGApp.Main()
     Private ReadOnly Chap As DoriosG.FormChap = DForms.FormChap
 
-    ''' <summary>Opens chapter ChapRow's section list and makes it the active window.</summary>
-    Private Function OpenChapter(ByVal ChapRow As Integer) As DoriosG.FormSec
-        Chap.Activate()
-        SelectRow(Chap.DataGridView1, ChapRow)
-        Answering(Sub() PressOn(Chap.DataGridView1, Keys.Enter))
-        DForms.FormSec.Activate()
-        Return DForms.FormSec
-    End Function
-
     Private Function Names(ByVal C As Integer, ByVal Count As Integer) As String()
         Return Enumerable.Range(1, Count).Select(Function(S) DoriosG.DoriSub.Section(C, S).Name).ToArray()
     End Function

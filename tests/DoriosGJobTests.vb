@@ -105,10 +105,7 @@ Public Class DoriosGJobTests
 
     <Fact>
     Public Sub ANewSectionIsNamedAndItsPatternsSavedInANewFile()
-        Chap.Activate()
-        SelectRow(Chap.DataGridView1, 1)
-        Answering(Sub() Chap.ChapSelect())
-        Dim Sec = DForms.FormSec
+        Dim Sec = OpenChapter(1)
         SelectRow(Sec.DataGridView1, 30)
         Dim Naming As Action(Of Form) = Sub(D)
                                             CType(D, DoriosG.FormInputSecName).Text1.Text = "新しい節"

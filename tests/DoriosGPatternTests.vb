@@ -5,13 +5,7 @@ Public Class DoriosGPatternTests
 
     <Fact>
     Public Sub ReferenceShowsTheLabelledPatternsOfAnotherSection()
-        Dim Chap = DForms.FormChap
-        Chap.Activate()
-        SelectRow(Chap.DataGridView1, 1)
-        Answering(Sub() Chap.ChapSelect())
-        SelectRow(DForms.FormSec.DataGridView1, 1)
-        Answering(Sub() DForms.FormSec.SecSelect())
-        Dim Pat = DForms.FormPat
+        Dim Pat = OpenPattern(1, 1)
         Pat.Activate()
         ' Chapter 2, section 2 is chosen in the two pickers.
         Click(F.MenuFile, F.mnuReferFile, Sub(D)
@@ -45,18 +39,10 @@ Public Class DoriosGPatternTests
 
     <Fact>
     Public Sub ASectionIsCopiedIntoAnotherChapterWithItsFileAndDeletedAgain()
-        Dim Chap = DForms.FormChap
-        Chap.Activate()
-        SelectRow(Chap.DataGridView1, 2)
-        Answering(Sub() Chap.ChapSelect())
-        Dim Sec = DForms.FormSec
-        Sec.Activate()
+        Dim Sec = OpenChapter(2)
         SelectRow(Sec.DataGridView1, 1)
         Click(F.MenuEdit, F.mnuCopy)
-        Chap.Activate()
-        SelectRow(Chap.DataGridView1, 1)
-        Answering(Sub() Chap.ChapSelect())
-        Sec.Activate()
+        Sec = OpenChapter(1)
         SelectRow(Sec.DataGridView1, 20)
         Click(F.MenuEdit, F.mnuPaste)
         Dim Copy = DoriosG.DoriSub.Section(1, 20)

@@ -62,13 +62,19 @@ Module DoriosGApp
         Return DForms.FormMain
     End Function
 
-    ''' <summary>Opens section Sec of chapter ChapRow in the pattern editor.</summary>
-    Public Function OpenPattern(ByVal ChapRow As Integer, ByVal Sec As Integer) As DoriosG.FormPat
+    ''' <summary>Opens chapter ChapRow's section list with Enter and makes it the active window.</summary>
+    Public Function OpenChapter(ByVal ChapRow As Integer) As DoriosG.FormSec
         Dim Chap = DForms.FormChap
         Chap.Activate()
         SelectRow(Chap.DataGridView1, ChapRow)
-        Answering(Sub() Chap.ChapSelect())
-        SelectRow(DForms.FormSec.DataGridView1, Sec)
+        Answering(Sub() PressOn(Chap.DataGridView1, Keys.Enter))
+        DForms.FormSec.Activate()
+        Return DForms.FormSec
+    End Function
+
+    ''' <summary>Opens section Sec of chapter ChapRow in the pattern editor.</summary>
+    Public Function OpenPattern(ByVal ChapRow As Integer, ByVal Sec As Integer) As DoriosG.FormPat
+        SelectRow(OpenChapter(ChapRow).DataGridView1, Sec)
         Answering(Sub() DForms.FormSec.SecSelect())
         Return DForms.FormPat
     End Function
