@@ -12,13 +12,14 @@ Public Class TeprosEditTests
 
     <Fact>
     Public Sub UndoAndRedoTakeBackAndRepeatTyping()
-        Start("前")
-        TypeText(Box, "後ろ")
-        Assert.Equal("前後ろ", Box.Text)
+        Start("前。")
+        Box.Select(1, 0)
+        TypeText(Box, "後ろ" & vbCr)
+        Assert.Equal("前後ろ" & vbCrLf & "。", Box.Text)
         Click(F.MenuEdit, F.mnuUnDo)
-        Assert.Equal("前", Box.Text)
+        Assert.Equal("前。", Box.Text)
         Click(F.MenuEdit, F.mnuReDo)
-        Assert.Equal("前後ろ", Box.Text)
+        Assert.Equal("前後ろ" & vbCrLf & "。", Box.Text)
     End Sub
 
     <Fact>

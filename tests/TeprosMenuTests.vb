@@ -162,10 +162,11 @@ Public Class TeprosMenuTests
         Click(F.MenuFormula, F.mnuEditFormula)
         Dim Formula = TForms.FormFormula
         Assert.Contains("解の公式", Formula.Text1.Text)
-        Formula.Text1.AppendText("三平方の定理" & vbCrLf & "a^2+b^2=c^2" & vbCrLf)
         Formula.Activate()
+        Formula.Text1.Select(Formula.Text1.TextLength, 0)
+        TypeText(Formula.Text1, "三平方の定理" & vbCr & "a^2+b^2=c^2" & vbCr)
         Click(F.MenuFile, F.mnuSaveFile)
-        Assert.Contains("三平方の定理", ReadSjis(Path.Combine(Bank, "Formula.txt")))
+        Assert.Contains("三平方の定理" & vbCrLf & "a^2+b^2=c^2" & vbCrLf, ReadSjis(Path.Combine(Bank, "Formula.txt")))
         Click(F.MenuFormula, F.mnuUsedFormula)
         Assert.Contains("三平方の定理", TForms.FormNameList.List1.Items.Cast(Of Object).Select(Function(O) O.ToString()))
         Click(F.MenuPicture, F.mnuEditPicture)

@@ -110,13 +110,13 @@ Module Ui
         Menu.HideDropDown()
     End Sub
 
-    ''' <summary>Types S into Box, key by key, through the box's own key handling.</summary>
+    ''' <summary>
+    ''' Types S into Box, key by key, as the box's window receives each character (vbCr is Enter).
+    ''' </summary>
     Public Sub TypeText(ByVal Box As TextBox, ByVal S As String)
-        Dim OnKeyPress = GetType(Control).GetMethod("OnKeyPress", BindingFlags.NonPublic Or BindingFlags.Instance)
+        Dim WndProc = GetType(TextBox).GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance)
         For Each C As Char In S
-            Dim E As New KeyPressEventArgs(C)
-            OnKeyPress.Invoke(Box, {E})
-            If Not E.Handled Then Box.SelectedText = C
+            WndProc.Invoke(Box, {Message.Create(Box.Handle, &H102, New IntPtr(AscW(C)), IntPtr.Zero)})
         Next
     End Sub
 

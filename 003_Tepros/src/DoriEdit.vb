@@ -461,10 +461,12 @@ Module DoriEdit
                         .SelectionStart = WP
                     End With
                 Else
-                    ' KeyAscii is left unchanged here, so the TextBox inserts the line break
-                    ' itself.
                     DoB(DataNo, P) = DoB(DataNo, P) & vbCrLf
                 End If
+                ' The line break is put in here as vbCrLf, as the undo record has it; a TextBox
+                ' left to insert it itself may put in a bare LF.
+                DT1.SelectedText = vbCrLf
+                KeyAscii = 0
                 DoInF = False
 
             Case Else       '他のキー
