@@ -70,6 +70,11 @@ Public Class DoriosGPatternTests
         Assert.Equal(Original, Pat.Text1.Text)
         Click(F.MenuEdit, F.mnuReDo)
         Assert.Equal(Typed, Pat.Text1.Text)
+        ' Undoing a cut puts back the cut text with nothing after it lost.
+        Pat.Text1.Select(Typed.IndexOf("+1"), 2)
+        Click(F.MenuEdit, F.mnuCut)
+        Click(F.MenuEdit, F.mnuUnDo)
+        Assert.Equal(Typed, Pat.Text1.Text)
         ' Replacing every match from the top, several in one line, with a longer word.
         Pat.Text1.Select(0, 0)
         Click(F.MenuEdit, F.mnuReplace)

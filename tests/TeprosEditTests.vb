@@ -26,12 +26,21 @@ Public Class TeprosEditTests
     Public Sub ShortcutKeysAndTheRightClickMenuRunTheSameEdits()
         Start("")
         TypeText(Box, "abc")
-        Assert.True(PressKey(F, Keys.Control Or Keys.Z))
+        Assert.True(PressKey(Box, Keys.Control Or Keys.Z))
         Assert.Equal("", Box.Text)
         F.ContextMenuStrip1.Show(Box, New Point(5, 5))
         F.pumReDo.PerformClick()
         F.ContextMenuStrip1.Close()
         Assert.Equal("abc", Box.Text)
+    End Sub
+
+    <Fact>
+    Public Sub UndoPutsBackExactlyWhatACutRemoved()
+        Start("alpha beta gamma" & vbCrLf & "delta alpha epsilon")
+        Box.Select(11, 5)
+        Click(F.MenuEdit, F.mnuCut)
+        Click(F.MenuEdit, F.mnuUnDo)
+        Assert.Equal("alpha beta gamma" & vbCrLf & "delta alpha epsilon", Box.Text)
     End Sub
 
     <Fact>
@@ -55,7 +64,8 @@ Public Class TeprosEditTests
 
     <Fact>
     Public Sub FindSelectsTheWordAndReplaceAllChangesEveryOne()
-        Start("x1 x2 x3")
+        ' The last match ends the text.
+        Start("x1 x2 3x")
         Box.Select(0, 0)
         Click(F.MenuEdit, F.mnuFind)
         Dim R = TForms.FormReplace
@@ -71,6 +81,6 @@ Public Class TeprosEditTests
         R.cmbAfter.Text = "y"
         Answering(Sub() R.btnAllReplace.PerformClick())
         R.Close()
-        Assert.Equal("y1 y2 y3", Box.Text)
+        Assert.Equal("y1 y2 3y", Box.Text)
     End Sub
 End Class

@@ -132,11 +132,15 @@ Module Ui
         GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(C, {New KeyEventArgs(Key)})
     End Sub
 
-    ''' <summary>Presses a shortcut key on a form, as its ProcessCmdKey receives it.</summary>
-    Public Function PressKey(ByVal F As Form, ByVal Key As Keys) As Boolean
-        Dim Msg As Message = Message.Create(F.Handle, &H100, CType(Key And Keys.KeyCode, IntPtr), IntPtr.Zero)
+    ''' <summary>
+    ''' Presses a shortcut key in control C as a user does: Ctrl goes down first, then the key
+    ''' reaches C's ProcessCmdKey.
+    ''' </summary>
+    Public Function PressKey(ByVal C As Control, ByVal Key As Keys) As Boolean
+        If (Key And Keys.Control) <> 0 Then PressOn(C, Keys.ControlKey Or Keys.Control)
+        Dim Msg As Message = Message.Create(C.Handle, &H100, CType(Key And Keys.KeyCode, IntPtr), IntPtr.Zero)
         Dim Args As Object() = {Msg, Key}
-        Return CBool(F.GetType().GetMethod("ProcessCmdKey", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(F, Args))
+        Return CBool(C.GetType().GetMethod("ProcessCmdKey", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(C, Args))
     End Function
 
     ''' <summary>Writes a file in the code's own encoding (Shift_JIS).</summary>

@@ -351,6 +351,8 @@ Friend Class FormPat
             Select Case PW
 			Case 1
 				.SelectionStart= P0
+				' The removed text goes back in without replacing any of the text after it.
+				.SelectionLength = 0
 				.Paste(AW)
 			Case 2
 				.SelectionStart= P0

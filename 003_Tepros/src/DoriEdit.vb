@@ -128,6 +128,8 @@ Module DoriEdit
 
                 Case 1
                     DT1.SelectionStart = N
+                    ' The removed text goes back in without replacing any of the text after it.
+                    DT1.SelectionLength = 0
                     DT1.Paste(W1)
 
                 Case 2

@@ -217,10 +217,10 @@ Friend Class FormReplace
             TX = .Text
             Select Case SearchP
                 Case 1
-                    TT = TX.Length
+                    TT = TX.Length + 1
                 Case 2
                     T = 1
-                    TT = TX.Length
+                    TT = TX.Length + 1
                 Case 3
                     ' SelectedF is cleared after the first pass, so later passes keep the original
                     ' TS and TT.
