@@ -75,20 +75,29 @@ Public Class DoriosGToolTests
 
     <Fact>
     Public Sub TheFormulaLibraryIsEditedAndItsNamesListed()
+        ' The File menu was last opened over a pattern editor.
+        Dim Pat = OpenPattern(1, 1)
+        Pat.Activate()
+        F.MenuFile.ShowDropDown()
+        F.MenuFile.HideDropDown()
         Click(F.MenuFormula, F.mnuEditFormula)
-        Assert.Contains("解の公式", DForms.FormFormula.Text1.Text)
-        ' Both libraries are edited and saved to the problem folder.
-        DForms.FormFormula.Text1.AppendText("円の面積" & vbCrLf & "S=πr^2" & vbCrLf)
-        Click(F.MenuFile, F.mnuSaveFile)
+        Dim Formula As TextBox = DForms.FormFormula.Text1
+        Assert.Contains("解の公式", Formula.Text)
+        ' Both libraries are edited and saved to the problem folder, the formulas with Ctrl+S.
+        Formula.Select(Formula.TextLength, 0)
+        TypeText(Formula, "円の面積" & vbCr & "S=πr^2" & vbCr)
+        Answering(Sub() PressKey(Formula, Keys.Control Or Keys.S))
         Assert.Contains("円の面積" & vbCrLf & "S=πr^2", ReadSjis(Path.Combine(DBank, "Formula.txt")))
         Click(F.MenuPicture, F.mnuEditPicture)
         DForms.FormPicLib.Text1.AppendText("Sub Dot(a)" & vbCrLf & "Line(0,0)-(a,a)" & vbCrLf & "EndSub" & vbCrLf)
         Click(F.MenuFile, F.mnuSaveFile)
         Assert.Contains("Sub Dot(a)", ReadSjis(Path.Combine(DBank, "Picture.txt")))
+        ' The name lists read the libraries just edited.
         Click(F.MenuFormula, F.mnuFormula1)
-        Assert.Contains("解の公式", DForms.FormNameList.List1.Items.Cast(Of Object).Select(Function(O) O.ToString()))
+        Assert.Contains("円の面積", DForms.FormNameList.List1.Items.Cast(Of Object).Select(Function(O) O.ToString()))
         Click(F.MenuPicture, F.mnuPicture1)
-        Assert.Contains("Box", DForms.FormNameList.List1.Items.Cast(Of Object).Select(Function(O) O.ToString()))
+        Assert.Contains("Dot", DForms.FormNameList.List1.Items.Cast(Of Object).Select(Function(O) O.ToString()))
+        Pat.Close()
     End Sub
 
     <Fact>

@@ -159,13 +159,18 @@ Public Class TeprosMenuTests
 
     <Fact>
     Public Sub FormulaAndPictureLibrariesAreEditedSavedAndTheirNamesListed()
+        ' The File menu was last opened over the text editor.
+        TForms.FormTepros.Activate()
+        F.MenuFile.ShowDropDown()
+        F.MenuFile.HideDropDown()
         Click(F.MenuFormula, F.mnuEditFormula)
         Dim Formula = TForms.FormFormula
         Assert.Contains("解の公式", Formula.Text1.Text)
         Formula.Activate()
         Formula.Text1.Select(Formula.Text1.TextLength, 0)
         TypeText(Formula.Text1, "三平方の定理" & vbCr & "a^2+b^2=c^2" & vbCr)
-        Click(F.MenuFile, F.mnuSaveFile)
+        ' Ctrl+S in the formula window saves the formulas, as File > save does there.
+        Answering(Sub() PressKey(Formula.Text1, Keys.Control Or Keys.S))
         Assert.Contains("三平方の定理" & vbCrLf & "a^2+b^2=c^2" & vbCrLf, ReadSjis(Path.Combine(Bank, "Formula.txt")))
         Click(F.MenuFormula, F.mnuUsedFormula)
         Assert.Contains("三平方の定理", TForms.FormNameList.List1.Items.Cast(Of Object).Select(Function(O) O.ToString()))

@@ -63,6 +63,14 @@ Friend Class FormMain
         End Select
     End Function
 
+    Private Sub FormMain_MdiChildActivate(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.MdiChildActivate
+        ' Under Mono a shortcut typed in a child window reaches the menu items without passing
+        ' ProcessCmdKey, so its handlers also run whenever another child comes to the front.
+        MenuFile_DropDownOpening(Nothing, Nothing)
+        MenuEdit_DropDownOpening(Nothing, Nothing)
+        MenuExe_DropDownOpening(Nothing, Nothing)
+    End Sub
+
     Private Sub MenuFile_DropDownOpening(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuFile.DropDownOpening
         DoInF = False
         FormNo = GetFormNo()
@@ -236,7 +244,7 @@ Friend Class FormMain
             mnuFormula1.Click, mnuFormula2.Click, mnuFormula3.Click, mnuFormula4.Click
         Try
             Dim CmdNo As Integer = GetTag(sender)
-            If CmdNo = 0 Then ShowForm(FormFormula) Else FormNameList.MenuFormula(CmdNo)
+            If CmdNo = 0 Then ShowForm(FormFormula) Else FormFormula.SepaFormula() : FormNameList.MenuFormula(CmdNo)
         Catch ex As Exception
             SystemError(ex)
         End Try
@@ -246,7 +254,7 @@ Friend Class FormMain
             mnuPicture1.Click, mnuPicture2.Click, mnuPicture3.Click, mnuPicture4.Click
         Try
             Dim CmdNo As Integer = GetTag(sender)
-            If CmdNo = 0 Then ShowForm(FormPicLib) Else FormNameList.MenuPic(CmdNo)
+            If CmdNo = 0 Then ShowForm(FormPicLib) Else FormPicLib.SepaPicLib() : FormNameList.MenuPic(CmdNo)
         Catch ex As Exception
             SystemError(ex)
         End Try

@@ -96,6 +96,15 @@ Friend Class FormMain
         SaveForm(Me, Nothing)
     End Sub
 
+    Private Sub FormMain_MdiChildActivate(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.MdiChildActivate
+        ' Under Mono a shortcut typed in a child window reaches the menu items without passing
+        ' ProcessCmdKey, so its handlers also run whenever another child comes to the front.
+        MenuFile_DropDownOpening(Nothing, Nothing)
+        MenuEdit_DropDownOpening(Nothing, Nothing)
+        MenuDorios_DropDownOpening(Nothing, Nothing)
+        MenuExe_DropDownOpening(Nothing, Nothing)
+    End Sub
+
     Private Sub MenuFile_DropDownOpening(ByVal sender As System.Object, ByVal e As System.EventArgs) _
             Handles MenuFile.DropDownOpening
         ' DoInF is cleared whenever any menu opens.
