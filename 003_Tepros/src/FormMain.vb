@@ -251,7 +251,8 @@ Friend Class FormMain
         Try
             Dim CmdNo As Integer
             CmdNo = CInt(DirectCast(sender, System.Windows.Forms.ToolStripMenuItem).Tag)
-            ' FormNo is the value cached by the last menu-opening handler, not a fresh lookup.
+            ' FormNo is the value cached by the last menu-opening handler or child activation,
+            ' not a fresh lookup.
             ' With no active child (cFormNon), commands go to FormTepros.
             Select Case FormNo
                 Case cFormNon, cFormTepros
