@@ -331,8 +331,8 @@ Friend Class FormSec
                                     My.Computer.FileSystem.DeleteFile(Path.Combine(ProbPath, FNFP(ChapA, SSU)))
                                 Catch ex As Exception
                                 End Try
-                                CopySectionType(Section(0, 0), Section(ChapA, SSU))
                                 SF(ChapA, Section(ChapA, SSU).FileNo) = 0
+                                CopySectionType(Section(0, 0), Section(ChapA, SSU))
                             End If
                         Next
                         '後をずらし
@@ -367,8 +367,8 @@ Friend Class FormSec
                             My.Computer.FileSystem.DeleteFile(Path.Combine(ProbPath, FNFP(Chap, SSU)))
                         Catch ex As Exception
                         End Try
-                        CopySectionType(Section(0, 0), Section(Chap, SSU))
                         SF(Chap, Section(Chap, SSU).FileNo) = 0
+                        CopySectionType(Section(0, 0), Section(Chap, SSU))
                     End If
                 Next SSU
                 Ref = True
