@@ -39,6 +39,7 @@ Public Class DoriosGToolTests
         Dim Other As String = Path.Combine(NewFolder(), "Problem")
         Directory.CreateDirectory(Other)
         Dim Sections As Integer = 0
+        Dim Fits As Boolean = False
         Click(F.MenuTool, F.mnuCopySec, Sub(D)
                                             Select Case D.GetType().Name
                                                 Case "FormInputFolder"
@@ -46,6 +47,7 @@ Public Class DoriosGToolTests
                                                     CType(D, DoriosG.FormInputFolder).txtFolderB.Text = Other
                                                     CType(D, DoriosG.FormInputFolder).btnOK.PerformClick()
                                                 Case "FormSelectChap"
+                                                    Fits = RowsFitFont(CType(D, DoriosG.FormSelectChap).List1)
                                                     PressOn(CType(D, DoriosG.FormSelectChap).List1, Keys.Enter)
                                                 Case "FormSelectSec"
                                                     ' From section 1, to section 2, into section 1.
@@ -55,6 +57,7 @@ Public Class DoriosGToolTests
                                             End Select
                                         End Sub)
         Assert.Equal(3, Sections)
+        Assert.True(Fits)
         Assert.Contains("正負の数", ReadSjis(Path.Combine(Other, "CHAP.NAM")))
         Assert.Equal(ReadSjis(Path.Combine(DBank, "CHAP1", "PROB2.PAT")), ReadSjis(Path.Combine(Other, "CHAP1", "PROB2.PAT")))
         Assert.Contains("正負の数の減法", ReadSjis(Path.Combine(Other, "CHAP1", "PAT.NAM")))
@@ -95,6 +98,7 @@ Public Class DoriosGToolTests
         ' The name lists read the libraries just edited.
         Click(F.MenuFormula, F.mnuFormula1)
         Assert.Contains("円の面積", DForms.FormNameList.List1.Items.Cast(Of Object).Select(Function(O) O.ToString()))
+        Assert.True(RowsFitFont(DForms.FormNameList.List1))
         Click(F.MenuPicture, F.mnuPicture1)
         Assert.Contains("Dot", DForms.FormNameList.List1.Items.Cast(Of Object).Select(Function(O) O.ToString()))
         Pat.Close()

@@ -24,6 +24,7 @@ Public Class TeprosDoriosTests
         Dim Dialog = Pick(F.MenuDorios1, 2, 2, True)
         Assert.Equal(" 1.正負の数", Dialog.ListChap.Items(0))
         Assert.Equal(" 2.12 分配法則", Dialog.ListSec.Items(1))
+        Assert.True(RowsFitFont(Dialog.ListChap) AndAlso RowsFitFont(Dialog.ListSec))
         Assert.True(Tepros.DoriSub.UsedY > Tepros.DoriSub.MarginTop)
         Dim Lines = Box.Text.Split({vbCrLf}, StringSplitOptions.RemoveEmptyEntries)
         Assert.Equal(";P ■&次の式を展開しなさい。&", Lines(0))

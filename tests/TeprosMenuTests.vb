@@ -174,6 +174,7 @@ Public Class TeprosMenuTests
         Assert.Contains("三平方の定理" & vbCrLf & "a^2+b^2=c^2" & vbCrLf, ReadSjis(Path.Combine(Bank, "Formula.txt")))
         Click(F.MenuFormula, F.mnuUsedFormula)
         Assert.Contains("三平方の定理", TForms.FormNameList.List1.Items.Cast(Of Object).Select(Function(O) O.ToString()))
+        Assert.True(RowsFitFont(TForms.FormNameList.List1))
         Click(F.MenuPicture, F.mnuEditPicture)
         Assert.Contains("Sub Box(", TForms.FormPicLib.Text1.Text)
         TForms.FormPicLib.Activate()

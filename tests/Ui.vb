@@ -143,6 +143,11 @@ Module Ui
         Return CBool(C.GetType().GetMethod("ProcessCmdKey", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(C, Args))
     End Function
 
+    ''' <summary>Whether the rows of List are as tall as its font, so that they don't overlap.</summary>
+    Public Function RowsFitFont(ByVal List As ListBox) As Boolean
+        Return List.GetItemRectangle(1).Top - List.GetItemRectangle(0).Top >= List.Font.Height
+    End Function
+
     ''' <summary>Writes a file in the code's own encoding (Shift_JIS).</summary>
     Public Sub WriteSjis(ByVal FullPath As String, ByVal Text As String)
         File.WriteAllText(FullPath, Text, System.Text.Encoding.GetEncoding("shift_jis"))

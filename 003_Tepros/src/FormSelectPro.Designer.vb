@@ -67,7 +67,6 @@ Partial Class FormSelectPro
         'ListChap
         '
         Me.ListChap.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.ListChap.ItemHeight = 12
         Me.ListChap.Location = New System.Drawing.Point(0, 12)
         Me.ListChap.Name = "ListChap"
         Me.ListChap.Size = New System.Drawing.Size(174, 416)
@@ -112,7 +111,6 @@ Partial Class FormSelectPro
         'ListSec
         '
         Me.ListSec.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.ListSec.ItemHeight = 12
         Me.ListSec.Location = New System.Drawing.Point(0, 12)
         Me.ListSec.Name = "ListSec"
         Me.ListSec.Size = New System.Drawing.Size(199, 416)
