@@ -83,4 +83,19 @@ Public Class TeprosEditTests
         R.Close()
         Assert.Equal("y1 y2 3y", Box.Text)
     End Sub
+
+    <Fact>
+    Public Sub EnterAfterAFindBreaksTheLineAndTakesNoText()
+        Start("x1 x2 3x")
+        Box.Select(0, 0)
+        Click(F.MenuEdit, F.mnuFind)
+        TForms.FormReplace.cmbBefore.Text = "x2"
+        Answering(Sub() TForms.FormReplace.btnNext.PerformClick())
+        TForms.FormReplace.Close()
+        TypeKey(Box, Keys.Home)
+        TypeText(Box, vbCr)
+        Assert.Equal(vbCrLf & "x1 x2 3x", Box.Text)
+        Click(F.MenuEdit, F.mnuUnDo)
+        Assert.Equal("x1 x2 3x", Box.Text)
+    End Sub
 End Class

@@ -114,10 +114,19 @@ Module Ui
     ''' Types S into Box, key by key, as the box's window receives each character (vbCr is Enter).
     ''' </summary>
     Public Sub TypeText(ByVal Box As TextBox, ByVal S As String)
-        Dim WndProc = GetType(TextBox).GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance)
         For Each C As Char In S
-            WndProc.Invoke(Box, {Message.Create(Box.Handle, &H102, New IntPtr(AscW(C)), IntPtr.Zero)})
+            BoxWindow(Box, &H102, AscW(C))
         Next
+    End Sub
+
+    ''' <summary>Presses a key such as an arrow or Home in Box, as the box's window receives it.</summary>
+    Public Sub TypeKey(ByVal Box As TextBox, ByVal Key As Keys)
+        BoxWindow(Box, &H100, Key)
+    End Sub
+
+    Private Sub BoxWindow(ByVal Box As TextBox, ByVal Msg As Integer, ByVal WParam As Integer)
+        Dim WndProc = GetType(TextBox).GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance)
+        WndProc.Invoke(Box, {Message.Create(Box.Handle, Msg, New IntPtr(WParam), IntPtr.Zero)})
     End Sub
 
     ''' <summary>Makes row Row (from 1) of a grid the current and only selected one.</summary>

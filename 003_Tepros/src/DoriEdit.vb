@@ -460,7 +460,7 @@ Module DoriEdit
                             Call SetDo(CnfF, WP, T1, W3)
                             .SelectedText = T1
                         End With
-                        .SelectionStart = WP
+                        .Select(WP, Len(T1))
                     End With
                 Else
                     DoB(DataNo, P) = DoB(DataNo, P) & vbCrLf
