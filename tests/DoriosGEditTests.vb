@@ -76,10 +76,7 @@ Public Class DoriosGEditTests
     Public Sub SectionsAndChaptersAreRenamed()
         Dim Sec = OpenChapter(1)
         SelectRow(Sec.DataGridView1, 5)
-        Click(F.MenuEdit, F.mnuRename, Sub(D)
-                                           CType(D, DoriosG.FormInputSecName).Text1.Text = "累乗と指数"
-                                           CType(D, DoriosG.FormInputSecName).btnOK.PerformClick()
-                                       End Sub)
+        Click(F.MenuEdit, F.mnuRename, Naming("累乗と指数"))
         Assert.Equal("累乗と指数", DoriosG.DoriSub.Section(1, 5).Name)
         Assert.Contains("累乗と指数", CStr(Sec.DataGridView1.Rows(4).Cells(0).Value))
         Chap.Activate()

@@ -107,16 +107,12 @@ Public Class DoriosGJobTests
     Public Sub ANewSectionIsNamedAndItsPatternsSavedInANewFile()
         Dim Sec = OpenChapter(1)
         SelectRow(Sec.DataGridView1, 30)
-        Dim Naming As Action(Of Form) = Sub(D)
-                                            CType(D, DoriosG.FormInputSecName).Text1.Text = "新しい節"
-                                            CType(D, DoriosG.FormInputSecName).btnOK.PerformClick()
-                                        End Sub
-        Answering(Sub() Sec.SecSelect(), OnDialog:=Naming)
+        Answering(Sub() Sec.SecSelect(), OnDialog:=Naming("新しい節"))
         Dim Pat = DForms.FormPat
         Assert.Equal("", Pat.Text1.Text)
         Pat.Text1.Text = "P01:{a=#}a+1" & vbCrLf & "A01:[a+1]" & vbCrLf
         Pat.Activate()
-        Click(F.MenuFile, F.mnuSaveFile, Naming)
+        Click(F.MenuFile, F.mnuSaveFile, Naming("新しい節"))
         Dim Made = DoriosG.DoriSub.Section(1, 30)
         Assert.Equal("新しい節", Made.Name)
         Assert.Contains("{a=#}a+1", ReadSjis(Path.Combine(DBank, "CHAP1", "PROB" & Made.FileNo & ".PAT")))

@@ -56,13 +56,9 @@ Public Class DoriosGPatternTests
         Assert.Equal("", DoriosG.DoriSub.Section(1, 20).Name)
         Assert.False(File.Exists(Copied))
         ' A section made next in the same run takes the file number just freed.
-        Dim Naming As Action(Of Form) = Sub(D)
-                                            CType(D, DoriosG.FormInputSecName).Text1.Text = "再利用"
-                                            CType(D, DoriosG.FormInputSecName).btnOK.PerformClick()
-                                        End Sub
-        Answering(Sub() Sec.SecSelect(), OnDialog:=Naming)
+        Answering(Sub() Sec.SecSelect(), OnDialog:=Naming("再利用"))
         DForms.FormPat.Text1.Text = "P01:{a=#}a" & vbCrLf
-        Click(F.MenuFile, F.mnuSaveFile, Naming)
+        Click(F.MenuFile, F.mnuSaveFile, Naming("再利用"))
         Assert.Equal(Copy.FileNo, DoriosG.DoriSub.Section(1, 20).FileNo)
         DForms.FormPat.Close()
     End Sub

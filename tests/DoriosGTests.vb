@@ -62,6 +62,14 @@ Module DoriosGApp
         Return DForms.FormMain
     End Function
 
+    ''' <summary>Answers FormInputSecName with the section name Name.</summary>
+    Public Function Naming(ByVal Name As String) As Action(Of Form)
+        Return Sub(D)
+                   CType(D, DoriosG.FormInputSecName).Text1.Text = Name
+                   CType(D, DoriosG.FormInputSecName).btnOK.PerformClick()
+               End Sub
+    End Function
+
     ''' <summary>Opens chapter ChapRow's section list with Enter and makes it the active window.</summary>
     Public Function OpenChapter(ByVal ChapRow As Integer) As DoriosG.FormSec
         Dim Chap = DForms.FormChap
