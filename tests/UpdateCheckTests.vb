@@ -23,7 +23,9 @@ Public Class UpdateCheckTests
             File.WriteAllText(Path.Combine(Served, "File.dat"), "Tepros5" & vbCrLf & Running.ToString() & vbCrLf)
             Assert.Equal({"この製品は最新版です。"}, Check(DialogResult.OK))
             File.WriteAllText(Path.Combine(Served, "File.dat"), "Tepros5" & vbCrLf & Newer.ToString() & vbCrLf)
-            ' The offer is taken; the updater is not served, and its download failure is caught.
+            ' The offer is taken. The updater is served here over plain HTTP only, which is not
+            ' trusted to run elevated, so the download fails and the failure is caught.
+            File.WriteAllText(Path.Combine(Path.GetDirectoryName(Served), "VerUp.exe"), "MZ")
             Dim Said = Check(DialogResult.OK)
             Assert.Contains("新しいバージョンは " & Newer.ToString() & " です。", Said(0))
             Assert.Equal("更新プログラムをダウンロードできません。", Said(1))

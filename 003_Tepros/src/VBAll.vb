@@ -1541,7 +1541,9 @@ Module VBAll
 
             D4 = IO.Path.Combine(SysFolder, "VerUp.exe")
             Try
-                My.Computer.Network.DownloadFile("http://www.zalvolix.example/VerUp/VerUp.exe", D4, "", "", False, 3000, True)
+                ' The updater is run elevated, so it is fetched only over HTTPS, which checks the
+                ' server's certificate and host and keeps the file from being changed on the way.
+                My.Computer.Network.DownloadFile("https://www.zalvolix.example/VerUp/VerUp.exe", D4, "", "", False, 3000, True)
             Catch ex As Exception
                 If StartUpF = False Then
                     MsgOkE("更新プログラムをダウンロードできません。")
