@@ -81,27 +81,26 @@ Public Class DoriosGPatternTests
         Click(F.MenuEdit, F.mnuCut)
         Click(F.MenuEdit, F.mnuUnDo)
         Assert.Equal(Typed, Pat.Text1.Text)
-        ' Replacing every match from the top, several in one line, with a longer word.
-        Pat.Text1.Select(0, 0)
-        Click(F.MenuEdit, F.mnuReplace)
-        Dim R = DForms.FormReplace
-        R.cmbBefore.Text = "a"
-        R.cmbAfter.Text = "aa"
-        Answering(Sub() R.btnAllReplace.PerformClick())
+        ' Replacing every match in every row, several in one row, with a longer word; the typed
+        ' "+1" is in the editor only.
+        Dim Asking = Function(Word As String, NewWord As String) Sub(D As Form)
+                                                                     CType(D, DoriosG.FormFindCond).Combo1.Text = Word
+                                                                     CType(D, DoriosG.FormFindCond).Combo2.Text = NewWord
+                                                                     CType(D, DoriosG.FormFindCond).btnOK.PerformClick()
+                                                                 End Sub
+        Click(F.MenuEdit, F.mnuReplace, Asking("a", "aa"))
         Dim Replaced As String = Pat.Text1.Text
         Assert.Contains("P01:{aa=#:b=#}(-aa)*(+b)+1" & vbCrLf, Replaced)
         Assert.Contains("A01:[-aa*b]" & vbCrLf, Replaced)
-        Pat.Activate()
         Click(F.MenuEdit, F.mnuUnDo)
         Assert.Equal(Typed, Pat.Text1.Text)
         Click(F.MenuEdit, F.mnuReDo)
         Assert.Equal(Replaced, Pat.Text1.Text)
-        ' Find selects the next match.
-        Pat.Text1.Select(0, 0)
-        R.cmbBefore.Text = "(-aa)"
-        Answering(Sub() R.btnNext.PerformClick())
-        Assert.Equal(Replaced.IndexOf("(-aa)"), Pat.Text1.SelectionStart)
-        R.Close()
+        ' Find lists the rows that hold the word.
+        Click(F.MenuEdit, F.mnuFind, Asking("(-aa)", ""))
+        Assert.Contains("P01:{aa=#:b=#}(-aa)*(+b)+1" & vbCrLf, DForms.FormPatAux.Text1.Text)
+        Assert.DoesNotContain("A01:", DForms.FormPatAux.Text1.Text)
+        DForms.FormPatAux.Close()
     End Sub
 
     <Fact>
@@ -129,5 +128,15 @@ Public Class DoriosGPatternTests
             Click(F.MenuEdit, F.mnuUnDo)
             Assert.Equal(Original, Pat.Text1.Text)
         Next
+        ' A line with a wrong label is listed and stops the job, and it stays in the editor.
+        Pat.Text1.Text = Original & "ZZZ:誤り" & vbCrLf
+        Click(F.MenuEdit, F.mnuInsert, Sub(D)
+                                           CType(D.Controls("chkP01"), CheckBox).CheckState = CheckState.Checked
+                                           CType(D, DoriosG.FormSelectPNo).btnOK.PerformClick()
+                                       End Sub)
+        Assert.Equal(Original & "ZZZ:誤り" & vbCrLf, Pat.Text1.Text)
+        Assert.Equal("ZZZ:誤り" & vbCrLf, DForms.FormPatAux.Text1.Text)
+        DForms.FormPatAux.Close()
+        Pat.Text1.Text = Original
     End Sub
 End Class

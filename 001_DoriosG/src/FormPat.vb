@@ -200,10 +200,11 @@ Friend Class FormPat
 				UnDo()
 			Case 2 'ReDo
 				ReDo()
-			Case Is < 9, Is > 11 '切り取り、貼り付け
+			Case Is < 9, 12, Is > 14 '切り取り、貼り付け
 				DoEdit(Index)
 			Case 9 '繰り下げ
 				GetPat
+				If PP<0 Then Exit Sub
 				PW=1
 				Dim F1 As New FormSelectPNo
 				F1.Text= "繰り下げ"
@@ -230,6 +231,7 @@ Friend Class FormPat
 				DispList
 			Case 10 '繰り上げ
 				GetPat
+				If PP<0 Then Exit Sub
 				PW=1
 				Dim F1 As New FormSelectPNo
 				F1.Text= "繰り上げ"
@@ -252,6 +254,7 @@ Friend Class FormPat
 				DispList
 			Case 11 '交換
 				GetPat
+				If PP<0 Then Exit Sub
 				PW=2
 				Dim F1 As New FormSelectPNo
 				F1.Text= "交換"
@@ -265,6 +268,8 @@ Friend Class FormPat
 				SetDo(6,P1,Mid(Str(P2),2),"")
 				DispList
 			Case 13  '検索
+				GetPat
+				If PP<0 Then Exit Sub
 				PW=1
 				Dim F1 As New FormFindCond
 				F1.ShowDialog
@@ -286,6 +291,8 @@ Friend Class FormPat
                     .Show()
                 End With
             Case 14 '置換 -------
+                GetPat()
+                If PP < 0 Then Exit Sub
                 PW = 2
                 Dim F1 As New FormFindCond
                 F1.ShowDialog()
@@ -366,16 +373,26 @@ Friend Class FormPat
                 GetWord(LT, BW) '文字列：Undoにより消される文字，数字：行数
                 Dim LB As Integer = Len(BW) 'Undoにより消される文字列の長さ
                 Dim Pm As Integer = 0
-                For P As Integer = 1 To P0
-                    GetWord(LT, TW) 'TW に Undoする折り返し文字を読み込む
-                    P0 = Val(TW) + Pm 'Undoする文字の位置を再計算
-                    ST = Microsoft.VisualBasic.Left(ST, P0 - 1) & AW & Mid(ST, P0 + LB) 'Undoを実行する
-                    Pm = Pm + LW - LB
+                ' P0 rows were changed. Each has its row index, its match count and the match
+                ' positions in the changed row, which are put back from the first on.
+                GetPat()
+                If PP < 0 Then Exit Sub
+                For P As Integer = 1 To Po
+                    GetWord(LT, TW) : Dim R As Integer = Val(TW)
+                    GetWord(LT, TW) : Dim Q As Integer = Val(TW)
+                    ST = Pat(R) : Pm = 0
+                    For K As Integer = 1 To Q
+                        GetWord(LT, TW) 'TW に Undoする折り返し文字を読み込む
+                        P0 = Val(TW) + Pm 'Undoする文字の位置を再計算
+                        ST = Microsoft.VisualBasic.Left(ST, P0 - 1) & AW & Mid(ST, P0 + LB) 'Undoを実行する
+                        Pm = Pm + LW - LB
+                    Next K
+                    Pat(R) = ST
                 Next P
-                .Text = ST 'テキストに戻す
-                .SelectionStart = P0 + LW - 1 'カーソル位置を最後にする
+                DispList()
             Case 4 '繰り下げ　Undo
                 GetPat
+                If PP < 0 Then Exit Sub
                 Dim PO As Integer = P0
                 For P1 As Integer = PO To 37
                     Pat(P1) = Pat(P1 + 4)
@@ -386,6 +403,7 @@ Friend Class FormPat
                 DispList
             Case 5 '繰り上げUndo
                 GetPat
+                If PP < 0 Then Exit Sub
                 Dim PO As Integer = P0
                 For P1 As Integer = 37 To PO Step -1
                     Pat(P1 + 4) = Pat(P1)
@@ -396,6 +414,7 @@ Friend Class FormPat
                 DispList
             Case 6 '交換Undo
                 GetPat
+                If PP < 0 Then Exit Sub
                 Dim P1 As Integer = P0
                 ' The other block's first row was stored as text in AW. Swapping again restores
                 ' the original order.
@@ -419,8 +438,8 @@ Friend Class FormPat
         Dim IX As Integer = DoIndex(DataNo)
         With Text1
             Dim ID As Integer = IX + 1 'Redoは ID をインクリメントすればよい
-            ' Stepping forward past 100 wraps to 1.
-            If ID > 100 Then ID = 1
+            ' Stepping forward past 100 wraps to 0, as undo steps back from 0 to 100.
+            If ID > 100 Then ID = 0
             PW = -DoNo(DataNo, ID) '一番おしまいに操作番号の正負を消去する
             If PW <= 0 Then Exit Sub
             IX = ID
@@ -444,15 +463,23 @@ Friend Class FormPat
                 Dim LW As Integer = Len(AW) 'Undoする文字列の長さ：置換後の長さ
                 GetWord(LT, BW) '文字列：Undoにより消される文字，数字：行数
                 Dim LB As Integer = Len(BW) 'Undoにより消される文字列の長さ
+                GetPat()
+                If PP < 0 Then Exit Sub
                 For P1 As Integer = 1 To Po
-                    GetWord(LT, TW) 'TW に Undoする折り返し文字を読み込む
-                    P0 = Val(TW) 'Redoする文字の位置を読み込み
-                    ST = Microsoft.VisualBasic.Left(ST, P0 - 1) & BW & Mid(ST, P0 + LW)
+                    GetWord(LT, TW) : Dim R As Integer = Val(TW)
+                    GetWord(LT, TW) : Dim Q As Integer = Val(TW)
+                    ST = Pat(R)
+                    For K As Integer = 1 To Q
+                        GetWord(LT, TW) 'TW に Undoする折り返し文字を読み込む
+                        P0 = Val(TW) 'Redoする文字の位置を読み込み
+                        ST = Microsoft.VisualBasic.Left(ST, P0 - 1) & BW & Mid(ST, P0 + LW)
+                    Next K
+                    Pat(R) = ST
                 Next P1
-                .Text = ST 'テキストに戻す
-                .SelectionStart = P0 + LB - 1 'カーソル位置を最後にする
+                DispList()
             Case 4 '繰り下げRedo
                 GetPat
+                If PP < 0 Then Exit Sub
                 Dim PO As Integer = P0
                 For P1 As Integer = 37 To PO Step -1
                     Pat(P1 + 4) = Pat(P1)
@@ -463,6 +490,7 @@ Friend Class FormPat
                 DispList
             Case 5 '繰り上げRedo
                 GetPat
+                If PP < 0 Then Exit Sub
                 Dim PO As Integer = P0
                 For P1 As Integer = PO To 37
                     Pat(P1) = Pat(P1 + 4)
@@ -473,6 +501,7 @@ Friend Class FormPat
                 DispList
             Case 6 '交換Redo
                 GetPat
+                If PP < 0 Then Exit Sub
                 Dim P1 As Integer = P0
                 Dim P2 As Integer = Val(AW)
                 For P0 = 0 To 3
