@@ -20,6 +20,18 @@ Public Class TeprosEditTests
         Assert.Equal("前。", Box.Text)
         Click(F.MenuEdit, F.mnuReDo)
         Assert.Equal("前後ろ" & vbCrLf & "。", Box.Text)
+        ' Past the hundred slots the history wraps, and the latest hundred edits are still undone
+        ' and redone.
+        Start("")
+        TypeText(Box, New String(vbCr, 105))
+        For I As Integer = 1 To 101
+            Click(F.MenuEdit, F.mnuUnDo)
+        Next
+        Assert.Equal(5, Box.Lines.Length - 1)
+        For I As Integer = 1 To 100
+            Click(F.MenuEdit, F.mnuReDo)
+        Next
+        Assert.Equal(105, Box.Lines.Length - 1)
     End Sub
 
     <Fact>

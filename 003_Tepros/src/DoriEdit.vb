@@ -204,8 +204,8 @@ Module DoriEdit
         W3 = ""
         P = DoIndex(DataNo)
         P2 = P + 1
-        ' Stepping forward past DoMax wraps to slot 1.
-        If P2 > DoMax Then P2 = 1
+        ' Stepping forward past DoMax wraps to slot 0, as undo steps back from 0 to DoMax.
+        If P2 > DoMax Then P2 = 0
         ' Only a negative code, meaning an undone entry, is redone.
         DoriSub.PW = -DoNo(DataNo, P2)
         If DoriSub.PW > 0 Then
@@ -504,7 +504,7 @@ Module DoriEdit
         ' Each list is a ring over slots 0 to DoMax, so the oldest entries are overwritten once it
         ' is full.
         DoP = DoIndex(DataNo) + 1
-        If DoP > DoMax Then DoP = 1
+        If DoP > DoMax Then DoP = 0
         DoIndex(DataNo) = DoP
         DoNo(DataNo, DoP) = P
         DoPos(DataNo, DoP) = I
@@ -569,7 +569,8 @@ Module DoriEdit
         Dim TD As Integer
         Dim DoP As Integer
 
-        ' TD is never assigned, so it stays 0 and these items always read list 0.
+        ' The items read the history of the editor in front.
+        TD = DataNo
         DoP = DoIndex(TD)
 
         With FormMain
