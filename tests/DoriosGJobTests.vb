@@ -62,11 +62,26 @@ Public Class DoriosGJobTests
         Dim Pat = OpenPattern(1, 2)
         Pat.Activate()
         Dim Shown1 As DoriosG.FormDisp = Nothing
+        ' In a small window, arrow keys scroll the picture to its last step and no further.
+        Dim Ends As Integer() = Nothing
         Click(F.MenuExe, F.mnuDisplay, Sub(D)
                                            Shown1 = CType(D, DoriosG.FormDisp)
+                                           D.Size = New Size(300, 200)
+                                           Try
+                                               For I As Integer = 1 To 300
+                                                   PreviewKey(Shown1.Picture1, Keys.Down)
+                                                   PreviewKey(Shown1.Picture1, Keys.Right)
+                                               Next
+                                               Ends = {Shown1.VScroll1.Value, Shown1.VScroll1.Maximum - Shown1.VScroll1.LargeChange + 1, Shown1.HScroll1.Value, Shown1.HScroll1.Maximum - Shown1.HScroll1.LargeChange + 1}
+                                           Catch ex As Exception
+                                               ' A value past Maximum throws, and Ends stays Nothing.
+                                           End Try
                                            D.Close()
                                        End Sub)
         Assert.NotNull(Shown1)
+        Assert.NotNull(Ends)
+        Assert.InRange(Ends(0), Math.Max(1, Ends(1) - 1), Ends(1))
+        Assert.InRange(Ends(2), Math.Max(1, Ends(3) - 1), Ends(3))
         Assert.True(DoriosG.DoriSub.UsedY > DoriosG.DoriSub.MarginTop)
         Dim Before = PdfFiles()
         Pat.Activate()

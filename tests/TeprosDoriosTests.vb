@@ -33,6 +33,27 @@ Public Class TeprosDoriosTests
         Assert.Equal(";H 【ヒント】$&分配法則 a(b+c)=ab+ac を使います。&", Lines(3))
         Assert.StartsWith(";S 【解答】$", Lines(4))
         Assert.Equal(";R 10", Lines(5))
+        ' In a small window, arrow keys scroll the preview to its last step and no further.
+        Dim Ends As Integer() = Nothing
+        Click(F.MenuDorios, F.MenuDorios1, Sub(D)
+                                               Dim S = CType(D, Tepros.FormSelectPro)
+                                               S.ListChap.SelectedIndex = 1
+                                               S.ListSec.SelectedIndex = 1
+                                               S.Size = New Size(480, 170)
+                                               Try
+                                                   For I As Integer = 1 To 300
+                                                       PreviewKey(S.Picture1, Keys.Down)
+                                                       PreviewKey(S.Picture1, Keys.Right)
+                                                   Next
+                                                   Ends = {S.VScroll1.Value, S.VScroll1.Maximum - S.VScroll1.LargeChange + 1, S.HScroll1.Value, S.HScroll1.Maximum - S.HScroll1.LargeChange + 1}
+                                               Catch ex As Exception
+                                                   ' A value past Maximum throws, and Ends stays Nothing.
+                                               End Try
+                                               D.Close()
+                                           End Sub)
+        Assert.NotNull(Ends)
+        Assert.InRange(Ends(0), Math.Max(1, Ends(1) - 1), Ends(1))
+        Assert.InRange(Ends(2), Math.Max(1, Ends(3) - 1), Ends(3))
     End Sub
 
     <Fact>

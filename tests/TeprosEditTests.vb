@@ -94,6 +94,16 @@ Public Class TeprosEditTests
         Answering(Sub() R.btnAllReplace.PerformClick())
         R.Close()
         Assert.Equal("y1 y2 3y", Box.Text)
+        ' A replacement word typed once the match is found still replaces that match.
+        Box.Select(0, 0)
+        Click(F.MenuEdit, F.mnuReplace)
+        R = TForms.FormReplace
+        R.cmbBefore.Text = "y2"
+        Answering(Sub() R.btnNext.PerformClick())
+        R.cmbAfter.Text = "z2"
+        Answering(Sub() R.btnReplace.PerformClick())
+        R.Close()
+        Assert.Equal("y1 z2 3y", Box.Text)
     End Sub
 
     <Fact>

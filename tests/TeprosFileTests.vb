@@ -48,7 +48,11 @@ Public Class TeprosFileTests
     <Fact>
     Public Sub OpeningAPatternFileMakesItsProblems()
         Dim FullPath = TeprosFile("pattern.pat", "", "DEF:#=2" & vbCrLf & "PRO:&計算しなさい。&" & vbCrLf & "P01:{a=#}a+3" & vbCrLf & "A01:[a+3]" & vbCrLf & "終わり")
+        ' A changed text is offered for saving first.
+        TypeText(Editor.Text1, "変更")
+        Shown.Clear()
         Click(F.MenuFile, F.mnuMakePro, Choosing(FullPath), DialogResult.No)
+        Assert.Equal({"テキストを保存しますか。"}, Shown)
         Assert.Equal(";P ■&計算しなさい。&" & vbCrLf & ";P 　2+3" & vbCrLf & ";A 【答え】5" & vbCrLf & ";S 【解答】$5" & vbCrLf & "終わり" & vbCrLf, Editor.Text1.Text)
         Assert.Equal(Path.ChangeExtension(FullPath, "txt"), Editor.Text)
     End Sub

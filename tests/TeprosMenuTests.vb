@@ -144,6 +144,16 @@ Public Class TeprosMenuTests
                                            SelectRow(Grid, 5)
                                            Names.pumDelete.PerformClick()
                                            Rename(6, "自作スタイル")
+                                           ' Three styles pasted at row 9 fill rows 9 and 10 only.
+                                           SelectRow(Grid, 1)
+                                           Grid.Rows(1).Cells(0).Selected = True
+                                           Grid.Rows(2).Cells(0).Selected = True
+                                           Names.pumCopy.PerformClick()
+                                           SelectRow(Grid, 9)
+                                           Names.pumPaste.PerformClick()
+                                           Assert.Equal({"Ｂ４縦１段", "Ｂ４縦２段"}, {Grid.Rows(8).Cells(0).Value, Grid.Rows(9).Cells(0).Value})
+                                           Grid.Rows(9).Cells(0).Selected = True
+                                           Names.pumDelete.PerformClick()
                                            D.Close()
                                        End Sub)
         Dim Expected = {"Ｂ４縦１段", "Ｂ４縦２段", "Ｂ５縦１段", "Ｂ５縦２段", "Ａ４縦１段改", "自作スタイル"}
@@ -175,6 +185,18 @@ Public Class TeprosMenuTests
         Click(F.MenuFormula, F.mnuUsedFormula)
         Assert.Contains("三平方の定理", TForms.FormNameList.List1.Items.Cast(Of Object).Select(Function(O) O.ToString()))
         Assert.True(RowsFitFont(TForms.FormNameList.List1))
+        ' When the save asked for on closing fails, the window stays open with its edits.
+        Dim Saved As String = Path.Combine(Bank, "Formula.txt")
+        File.Move(Saved, Saved & ".keep")
+        Directory.CreateDirectory(Saved)
+        Formula.Activate()
+        TypeText(Formula.Text1, "余弦定理")
+        Answering(Sub() Formula.Close(), DialogResult.Yes)
+        Assert.True(Formula.Visible)
+        Directory.Delete(Saved)
+        File.Move(Saved & ".keep", Saved)
+        Answering(Sub() Formula.Close(), DialogResult.Yes)
+        Assert.Contains("余弦定理", ReadSjis(Saved))
         Click(F.MenuPicture, F.mnuEditPicture)
         Assert.Contains("Sub Box(", TForms.FormPicLib.Text1.Text)
         TForms.FormPicLib.Activate()
@@ -197,8 +219,10 @@ Public Class TeprosMenuTests
 
     <Fact>
     Public Sub TextSettingsApplyTheFontToTheOpenEditors()
+        ' The size is typed key by key into the emptied box.
         Click(F.MenuTool, F.MenuTool1, Sub(D)
-                                           CType(D, Tepros.FormSetText).txtTextFontSize.Text = "16"
+                                           CType(D, Tepros.FormSetText).txtTextFontSize.Text = ""
+                                           TypeText(CType(D, Tepros.FormSetText).txtTextFontSize, "16")
                                            CType(D, Tepros.FormSetText).btnOk.PerformClick()
                                        End Sub)
         Assert.Equal(16, CInt(TForms.FormTepros.Text1.Font.Size))

@@ -141,6 +141,11 @@ Module Ui
         GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(C, {New KeyEventArgs(Key)})
     End Sub
 
+    ''' <summary>Presses a key on a control, as its PreviewKeyDown handlers receive it.</summary>
+    Public Sub PreviewKey(ByVal C As Control, ByVal Key As Keys)
+        GetType(Control).GetMethod("OnPreviewKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(C, {New PreviewKeyDownEventArgs(Key)})
+    End Sub
+
     ''' <summary>
     ''' Presses a shortcut key in control C as a user does: Ctrl goes down first, then the key
     ''' reaches C's ProcessCmdKey.

@@ -176,7 +176,8 @@ Friend Class FormDisp
 
             Case Keys.Down
                 Y = VScroll1.Value + VScroll1.SmallChange
-                If Y > OutHeight Then Y = OutHeight
+                ' Values count ScrollY-pixel steps, so the last one is OutHeight / ScrollY.
+                If Y > OutHeight / ScrollY Then Y = Int(OutHeight / ScrollY)
                 VScroll1.Value = Y
                 e.IsInputKey = True
 
@@ -188,7 +189,7 @@ Friend Class FormDisp
 
             Case Keys.Right
                 X = HScroll1.Value + HScroll1.SmallChange
-                If X > OutWidth Then X = OutWidth
+                If X > OutWidth / ScrollX Then X = Int(OutWidth / ScrollX)
                 HScroll1.Value = X
                 e.IsInputKey = True
 

@@ -47,9 +47,8 @@ Friend Class FormFormula
                     Case vbYes
                         FormulaText = Text1.Text
                         SaveFormula()
-                        ' If the save does not succeed, WriteF stays set, but the close still goes
-                        ' ahead.
-                        If OkF Then WriteF = False
+                        ' If the save does not succeed, WriteF stays set and the window stays open.
+                        If OkF Then WriteF = False Else eventArgs.Cancel = True
                     Case vbCancel
                         eventArgs.Cancel = True
                     Case Else

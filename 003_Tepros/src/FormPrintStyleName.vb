@@ -72,10 +72,11 @@ Friend Class FormPrintStyleName
     End Sub
 
     Private Sub DataGridView1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles DataGridView1.KeyPress
-        Select Case Asc(e.KeyChar)
-            ' Any printable key opens the editor with that character replacing the cell text.
+        Select Case AscW(e.KeyChar)
+            ' Any printable key, kana and kanji too, opens the editor with that character
+            ' replacing the cell text.
             Case Is > 31
-                SetText(Chr(Asc(e.KeyChar)))
+                SetText(e.KeyChar)
                 ' Puts the caret after the typed character so further typing appends.
                 Text1.SelectionStart = 1
         End Select
@@ -131,7 +132,8 @@ Friend Class FormPrintStyleName
                     DispName(R2)
                     R2 += -1
                 Next
-                For I = 1 To QSN
+                ' Only the styles that fit above row 10 are pasted.
+                For I = 1 To Math.Min(QSN, 11 - R1)
                     CopyPrintStyle(QStyle(I), PStyle(R1))
                     DispName(R1)
                     R1 += 1

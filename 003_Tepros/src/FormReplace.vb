@@ -79,7 +79,8 @@ Friend Class FormReplace
         FoundF = False
     End Sub
     Private Sub Combo2_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmbAfter.TextChanged
-        btnReplace.Enabled = False
+        ' A new replacement word leaves the found match as it is, so it can still be replaced.
+        btnReplace.Enabled = FormReplaceF And FoundF
     End Sub
     Private Sub btnNext_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles btnNext.Click
         Call GetData()
@@ -210,8 +211,9 @@ Friend Class FormReplace
                 FoundF = False
             Else
                 ' T is 1-based for InStr while SelectionStart is 0-based, so T starts at the
-                ' cursor.
+                ' cursor. The selection is kept to be put back when nothing is found.
                 T = .SelectionStart + 1
+                nF1 = .SelectionStart : nF2 = .SelectionLength
             End If
             If FWord = "" Then Exit Sub
             TX = .Text

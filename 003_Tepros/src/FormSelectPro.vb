@@ -346,7 +346,8 @@ Partial Friend Class FormSelectPro
                 e.IsInputKey = True
             Case Keys.Down
                 Dim NewY As Integer = Me.VScroll1.Value + Me.VScroll1.SmallChange
-                If NewY > OutHeight Then NewY = OutHeight
+                ' Values count 2-pixel steps, so the last one is OutHeight / 2.
+                If NewY > OutHeight \ 2 Then NewY = OutHeight \ 2
                 Me.VScroll1.Value = NewY
                 e.IsInputKey = True
             Case Keys.Left
@@ -356,7 +357,7 @@ Partial Friend Class FormSelectPro
                 e.IsInputKey = True
             Case Keys.Right
                 Dim NewX As Integer = Me.HScroll1.Value + Me.HScroll1.SmallChange
-                If NewX > OutWidth Then NewX = OutWidth
+                If NewX > OutWidth \ 2 Then NewX = OutWidth \ 2
                 Me.HScroll1.Value = NewX
                 e.IsInputKey = True
             ' Enter and Escape are claimed here too, so the picture receives them as input keys.

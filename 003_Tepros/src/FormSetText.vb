@@ -71,10 +71,11 @@ Friend Class FormSetText
         With txtTextFontSize
             RetStr = .Text
             CheckTextLeave(RetStr, 1, 72, RetInt)
-            .Text = RetStr
+            ' An emptied box is left empty, so the user can type the new size into it.
+            If .Text > "" Then .Text = RetStr
         End With
         ' Update the copy on every edit so the preview follows each keystroke.
-        TextFontSize1 = IVal(txtTextFontSize.Text)
+        TextFontSize1 = RetInt
         DisplaySample()
     End Sub
 

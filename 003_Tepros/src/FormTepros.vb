@@ -115,10 +115,12 @@ Class FormTepros
 					QuerySaveText(TeprosFileName, Text1.Text)
 					If OkF = False Then Exit Sub
 				End If
+				' A file that cannot be read leaves the text and its file name as they were.
+				FFile = TeprosFileName
 				InputOpenFileName(TeprosFileName, Tepro.FilterNo)
 				If OkF = False Then Exit Sub
 				LoadText((TeprosFileName), T1)
-				If OkF = True Then SetFileName()
+				If OkF = True Then SetFileName() Else TeprosFileName = FFile : Exit Sub
 				
 				Text1.Text = T1
 				Text1.SelectionStart = 0
@@ -128,7 +130,12 @@ Class FormTepros
 				
 			Case 3 '拡張子が.patのファイルを開く場合
 				
+				If LoadF = True Then
+					QuerySaveText(TeprosFileName, Text1.Text)
+					If OkF = False Then Exit Sub
+				End If
 				Fvb = 2
+				FFile = TeprosFileName
 				InputOpenFileName(TeprosFileName, Fvb)
 				If OkF = False Then Exit Sub
 				LoadText((TeprosFileName), T1)
@@ -137,6 +144,9 @@ Class FormTepros
 					' The name is changed to .txt so a later save doesn't write over the pattern
 					' file. Fvb is a local so Tepro.FilterNo keeps its value.
 					TeprosFileName = System.IO.Path.ChangeExtension(TeprosFileName, "txt")
+				Else
+					TeprosFileName = FFile
+					Exit Sub
 				End If
 				ChangePatToPro(T1)
 				Text1.Text = T1
