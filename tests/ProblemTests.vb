@@ -17,4 +17,14 @@ Public Class ProblemTests
         Assert.Equal("&1*x+0 = 2*3^1 (y)&2･x", Pro(1))
         Assert.Equal("&0+x-0&6", Pro(11))
     End Sub
+
+    <Fact>
+    Public Sub ImaginaryRootsCoefficientsOfOneAndPictureNamesAreMadeRight()
+        ' √-1·√-1 = -1.
+        Assert.Equal("-1", Make("", "x", "[R(-1)*R(-1)]")(11))
+        ' A coefficient of 1 before a two-character variable leaves the variable alone.
+        Assert.Equal("`x", Make("", "{a=1}a", "[a]`x")(11))
+        ' A picture name with no "(" after it ends with the line.
+        Assert.Equal("\図A", Make("", "\図A", "x")(1))
+    End Sub
 End Class

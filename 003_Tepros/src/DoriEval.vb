@@ -1276,6 +1276,8 @@ Module DoriEval
                         ' 2√3·√6: √18 = 3√2, so B = 3 and 6 is added to the √2 column.
                         C1 = Rt(R1) * Rt(R2)
                         C2 = 1 : SimplicateR() : B = C1     'Simplication of numerator
+                        ' √-a·√-b = i²√(ab) = -√(ab).
+                        If Rt(R1) < 0 And Rt(R2) < 0 Then B = -B
                         LoadVal2()      'A1 = StA(P1, R1), A2 = StB(P1, R1) B1 = StA(P2, R2), B2 = StB(P2, R2)
                         C1 = A1 * B1 : C2 = A2 * B2
                         ' The product is moved to B1 and B2 first, because Add1 calls LCM,
@@ -1427,7 +1429,7 @@ Module DoriEval
         For R = 0 To RN
             If I = Rt(R) Then Exit Sub
         Next
-        If RN > RM Then RaiseError(WP, 3)
+        If RN >= RM Then RaiseError(WP, 3)
         RN = R : Rt(R) = I
     End Sub
     Private Sub Ration()
@@ -1558,7 +1560,7 @@ Module DoriEval
         If P1 = PB Then WP = StW(1)
         WP1 = WP
     End Sub
-    Private Sub EvalOpe1(ByVal PaN As Integer, ByVal VX As Integer)
+    Private Sub EvalOpe1(ByRef PaN As Integer, ByVal VX As Integer)
         ';Evaluate operators(sub)
         If Asc(V) < 0 Then
             Select Case V
@@ -1824,7 +1826,7 @@ Module DoriEval
                             ' to nothing or to a minus sign, so 1(a+b) becomes (a+b).
                             KS = Left(WB, 1)            'Check if next is variable
                             Select Case KS
-                                Case "(", "a" To "z", "A" To "Z", "Ａ" To "Ｚ", "α" To "ω", Chr(7)
+                                Case "(", "a" To "z", "A" To "Z", "Ａ" To "Ｚ", "α" To "ω", Chr(7), "`"
                                     WA = VB & WB        'When next character is a variable
                             End Select
                         Else
@@ -2360,9 +2362,10 @@ Module DoriEval
                 If Mid(WP, P, 4) = "Loop" Then GetPicName = "\Loop" : P = P + 3 : Exit Function
         End Select
         ' Any other picture name is copied up to and including the next "(".
+        ' A name with no "(" after it ends with the text.
         Do
             V = GetNChr(WP, P) : GetPicName = GetPicName & V
-        Loop Until V = "("
+        Loop Until V = "(" Or V = ""
     End Function
 
 

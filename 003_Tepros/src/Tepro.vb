@@ -76,9 +76,10 @@ Module Tepro
     ''' </summary>
     Public Sub PrintT()
         Static G(1000) As Integer
-        ' Entries 1 to 1000 hold text lines, while 1001 and 1002 are reserved for the break
-        ' entries used when sorting.
+        ' Entries 1 to NB hold text lines, while NB + 1 and NB + 2 are reserved for the break
+        ' entries used when sorting. Both arrays are sized to the text when it is parsed.
         Static Line(1002) As String
+        Dim NB As Integer
         Static NLine As Integer
         Static WP As String
 
@@ -132,6 +133,9 @@ Module Tepro
             End With
             NLine = 0
             S = ""
+            ' One entry for each line end, and G has room for a break after every line.
+            NB = (Len(W) - Len(Replace(W, vbCrLf, ""))) \ 2
+            ReDim Line(NB + 2), G(2 * NB + 2)
             Do
                 L = InStr(W, vbCrLf)
                 If L = 0 Then Exit Do
@@ -166,11 +170,11 @@ Module Tepro
                 G(LP) = LP
             Next
             If SortItemF Then
-                ReDim N(1002)
+                ReDim N(NB + 2)
                 ' Break entries have weight 0, so they add no spacing, and key 9 sorts them after
                 ' every part.
-                Line(1001) = ";R 0N" : Line(1002) = ";R 0P"
-                N(1001) = 9 : N(1002) = 9
+                Line(NB + 1) = ";R 0N" : Line(NB + 2) = ";R 0P"
+                N(NB + 1) = 9 : N(NB + 2) = 9
                 For LP = 2 To NLine
                     W = Left$(Line(LP), 3)
                     If Left$(W, 1) = ";" And Right$(W, 1) = " " Then
@@ -184,16 +188,17 @@ Module Tepro
                             ' in G just after it.
                             If S = "N" Or S = "P" Then
                                 Line(LP) = Left$(Line(LP), Len(Line(LP)) - 1)
-                                JS = LP + 1
+                                ' Breaks put in before it have moved line LP down in G.
+                                JS = Array.IndexOf(G, LP) + 1
                                 For LS = NLine To JS Step -1
                                     G(LS + 1) = G(LS)
                                 Next
                                 If S = "N" Then
-                                    G(JS) = 1001
+                                    G(JS) = NB + 1
                                 Else
-                                    G(JS) = 1002
+                                    G(JS) = NB + 2
                                 End If
-                                N(JS) = 9
+                                N(G(JS)) = 9
                                 NLine = NLine + 1
                             End If
                         End If
@@ -467,6 +472,8 @@ Module Tepro
                     SK = 0
                     WZ = Mid$(Str(MK), 2) + "．"
                     WP = Left$(WP, K - 1) + WZ + Mid$(WP, J + 1)
+                    ' The search goes on after the inserted number.
+                    J = K + Len(WZ) - 1
                     ProNo = WZ
                 Case "●"
                     K = J
@@ -478,6 +485,7 @@ Module Tepro
                     End If
                     WZ = "(" + Mid(Str(SK), 2) + ") "
                     WP = Left$(WP, K - 1) + WZ + Mid$(WP, J + 1)
+                    J = K + Len(WZ) - 1
                     ProNo = ProNo + WZ
             End Select
         Loop Until W = ""
