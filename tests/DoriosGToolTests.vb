@@ -15,6 +15,20 @@ Public Class DoriosGToolTests
         Assert.Equal("文字式", Copy.Name)
         Assert.NotEqual(DoriosG.DoriSub.Chapter(2).FileNo, Copy.FileNo)
         Assert.True(File.Exists(Path.Combine(DBank, "CHAP" & Copy.FileNo, "PROB2.PAT")))
+        ' Deleting an empty chapter and the copy, which holds sections, and cancelling at the
+        ' copy: the empty chapter is gone from the list too.
+        Chap.Activate()
+        SelectRow(Chap.DataGridView1, 9)
+        Answering(Sub() Chap.ChapSelect(), OnDialog:=Sub(D)
+                                                          CType(D, DoriosG.FormInputChapName).Text1.Text = "空の章"
+                                                          CType(D, DoriosG.FormInputChapName).btnOK.PerformClick()
+                                                      End Sub)
+        Chap.Activate()
+        SelectRow(Chap.DataGridView1, 9)
+        Chap.DataGridView1.Rows(9).Cells(0).Selected = True
+        Click(F.MenuEdit, F.mnuErase, Answer:=DialogResult.Cancel)
+        Assert.Equal("", CStr(Chap.DataGridView1.Rows(8).Cells(0).Value))
+        Assert.Equal("文字式", CStr(Chap.DataGridView1.Rows(9).Cells(0).Value))
     End Sub
 
     <Fact>
@@ -111,7 +125,7 @@ Public Class DoriosGToolTests
         Const Head As String = ";ProjectName=Dorios" & vbCrLf & ";FileVersion=5.03" & vbCrLf
         WriteSjis(Path.Combine(Other, "CHAP.NAM"), "5.03,1,章" & vbCrLf & "1,")
         WriteSjis(Path.Combine(Other, "CHAP1", "PAT.NAM"), "5.03,1,節" & vbCrLf & "1,1,1")
-        WriteSjis(Path.Combine(Other, "CHAP1", "PROB1.PAT"), "5.03" & vbCrLf & "#=1" & vbCrLf & "&計算&" & vbCrLf & "{a=#}x;F 解の公式$+;F 未定義$\円(a)\三角(a)" & vbCrLf)
+        WriteSjis(Path.Combine(Other, "CHAP1", "PROB1.PAT"), "5.03" & vbCrLf & "#=1" & vbCrLf & "&計算&" & vbCrLf & "{a=#}x;F 解の公式$+;F 未定義$\円(a)\三角(a)" & vbCrLf & "x\" & vbCrLf)
         WriteSjis(Path.Combine(Other, "Formula.txt"), Head & "解の公式" & vbCrLf & "x=1" & vbCrLf & "解の公式" & vbCrLf & "x=2" & vbCrLf & "使わない公式" & vbCrLf & "y=0" & vbCrLf)
         Dim Sub1 As String = "(r)" & vbCrLf & "Line(0,0)-(r,r)" & vbCrLf & "EndSub" & vbCrLf
         WriteSjis(Path.Combine(Other, "Picture.txt"), Head & "Sub 円" & Sub1 & "Sub 円" & Sub1 & "Sub 四角" & Sub1)

@@ -453,13 +453,14 @@ Friend Class FormChap
                         M1 = 0
                         For J = 1 To 80
                             ' A chapter with any named section is kept. OK moves on to the next
-                            ' selected chapter, and Cancel stops the delete.
+                            ' selected chapter, and Cancel stops the delete after the chapters
+                            ' already deleted are shown and marked for saving.
                             If Section(I, J).Name > "" Then M1 = 1 : Exit For
                         Next
                         If M1 = 1 Then
                             K = MsgOKCancel("第" & Mid(Str(I), 2) & "章  " & Chapter(I).Name _
                                     & "  は、問題が登録されているため削除できません。")
-                            If K = vbCancel Then Exit Sub
+                            If K = vbCancel Then Exit For
                         Else
                             ' Errors from deleting files are ignored, so the row is still cleared
                             ' when the files are already gone.

@@ -228,7 +228,7 @@ Friend Class FormNameList
                                         ' Asc gives a negative value for a double-byte character,
                                         ' so only a backslash followed by such a character counts
                                         ' as a figure reference.
-                                        If Asc(F) < 0 Then
+                                        If F > "" AndAlso Asc(F) < 0 Then
 
                                             ' The name runs up to "(", so "\図A(1,2)" gives Nm =
                                             ' "図A". Without a "(" nothing is taken, and the search

@@ -237,13 +237,13 @@ Friend Class FormSec
         GetSelectRows(DataGridView1, SU, SV)
         SW = SV - SU + 1
         Select Case Index
-            Case 4 'コピー元設定
+            Case 4 '移動元設定
                 ChapA = Chap
                 PA = SU
                 PB = SV
                 EditSW = 1
                 EditCW = 0
-            Case 5 '移動元設定
+            Case 5 'コピー元設定
                 ChapA = Chap
                 PA = SU
                 PB = SV
@@ -256,7 +256,7 @@ Friend Class FormSec
                 ' source block, so it is refused. A target equal to PA is allowed.
                 If ChapA = ChapB And SU > PA And SU <= PB Then Exit Sub
                 If EditSW = 1 And ChapA = ChapB Then
-                    'コピー
+                    '移動
                     If SU > PB Then SU = SU - SW
                     For SSU = PA To PB
                         CopySectionType(Section(ChapA, SSU), SS(SSU))
