@@ -678,6 +678,8 @@ ErrRtn:
                 If P = 0 Then
                     D1 = W
                     W = ""
+                    ' The last line, with no line break after it, belongs to the body too.
+                    S = S & D1
                     Exit Do
                 End If
                 D1 = Left(W, P - 1)
@@ -892,6 +894,7 @@ ErrRtn:
         PrinterObject.Graphics.MeasureString(A, FontA, SizeA, SF, K, L)
         SA = A.Substring(0, K)
         PrinterObject.Graphics.DrawString(SA, FontA, SolidBrushA, RA)
+        FontA.Dispose() : SolidBrushA.Dispose() : SF.Dispose()
         ' A keeps only the unprinted rest. Callers can call again once per page until A is empty.
         A = A.Substring(K)
     End Sub
@@ -901,6 +904,7 @@ ErrRtn:
     Public Sub FillBox(GX1 As Single, GY1 As Single, GX2 As Single, GY2 As Single, Color1 As Integer)
         Dim BrushA As New SolidBrush(ColorTranslator.FromOle(Color1))
         GraphicsA.FillRectangle(BrushA, GX1, GY1, GX2 - GX1 + 1, GY2 - GY1 + 1)
+        BrushA.Dispose()
     End Sub
     ''' <summary>
     ''' Erl gives the last numbered label reached before the error. 1 means the open failed. 2 means

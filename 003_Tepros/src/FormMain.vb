@@ -426,6 +426,7 @@ Friend Class FormMain
             TextForeColor = DoriSub.TextForeColor
             FormSetText = New FormSetText
             FormSetText.ShowDialog()
+            FormSetText.Dispose()
             ' OkF is read here as the dialog's outcome. On cancel nothing is applied.
             If Not OkF Then Exit Sub
             ' This copy happens on every OK, whether or not anything else changed.
@@ -648,6 +649,7 @@ Friend Class FormMain
             swClose()
             OkF = True
         Catch ex As Exception
+            swClose()
             DoriSub.ErrorSaveFile(FileName)
             OkF = False
         End Try

@@ -124,8 +124,9 @@ Friend Class FormPrintCond
             End If
         Next
 
-        If cmbPrinterName.SelectedIndex < 0 Then
-            ' Used when the stored printer is not installed.
+        If cmbPrinterName.SelectedIndex < 0 And cmbPrinterName.Items.Count > 0 Then
+            ' Used when the stored printer is not installed. With no printer installed the list
+            ' stays empty.
             cmbPrinterName.SelectedIndex = 0
         End If
 
@@ -227,6 +228,7 @@ Friend Class FormPrintCond
         GetPaperStyle()
         f = New FormPrintStyleName
         f.ShowDialog()
+        f.Dispose()
         ' The style list may have changed, so the selection goes back to the first style, whose
         ' settings are shown without writing the old ones into it.
         PSNo = 1
@@ -447,6 +449,7 @@ Friend Class FormPrintCond
             OkF = True
 
         Catch
+            swClose()
             ErrorSaveFile(FNm1)
             OkF = False
         End Try

@@ -125,6 +125,7 @@ Friend Class FormSetText
         GraphicsA = Graphics1
         FillBox(0, 0, Picture1.Width, Picture1.Height, TextBackColor1)
         GraphicsA.DrawString("表示サンプル", TextFont, TextBrush, 0, 0)
+        TextFont.Dispose() : TextBrush.Dispose()
         Picture1.Refresh()
     End Sub
 

@@ -558,6 +558,7 @@ Class FormTepros
 			WriteF = False
 			OkF = True
 		Catch ex As Exception
+			swClose()
 			ErrorSaveFile(F)
 			OkF = False
 		End Try

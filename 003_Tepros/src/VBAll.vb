@@ -140,6 +140,7 @@ Module VBAll
                 Else
                     Dim V1 As String
                     V1 = Com.GetValue("")
+                    Com.Close()
                     If V1 = AppName Then
                     Else
                         Exit Sub
@@ -150,6 +151,7 @@ Module VBAll
                 KClass.SetValue("", AppName)
                 Dim KCom As Microsoft.Win32.RegistryKey = MyUser.CreateSubKey(CmdPath)
                 KCom.SetValue("", CommandLine)
+                KClass.Close() : KCom.Close()
             End If
         Catch ex As Exception
         End Try
