@@ -53,6 +53,8 @@ Friend Class FormDisp
             Me.Picture1.Height = H2
             DH = Picture1.ClientRectangle.Height
             HScroll1.Visible = False
+            ' A hidden bar scrolls nothing, so the picture is shown from its left edge.
+            HScroll1.Value = 0
         End If
 
         OutHeight = Bitmap1.Height - DH
@@ -62,6 +64,7 @@ Friend Class FormDisp
             Me.Picture1.Width = W2
             DW = Picture1.ClientRectangle.Width
             VScroll1.Visible = False
+            VScroll1.Value = 0
         End If
 
         ' Maximum is set so Value can reach OutWidth / ScrollX. The highest reachable Value is

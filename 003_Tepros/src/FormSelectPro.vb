@@ -237,6 +237,8 @@ Partial Friend Class FormSelectPro
 			Me.Picture1.Height = H1
 			H2 = Me.Picture1.ClientRectangle.Height
 			Me.HScroll1.Visible = False
+			' A hidden bar scrolls nothing, so the picture is shown from its left edge.
+			Me.HScroll1.Value = 0
 		End If
 		
 		OutHeight = Bitmap1.Height - H2
@@ -246,6 +248,7 @@ Partial Friend Class FormSelectPro
 			Me.Picture1.Width = W1
             W2 = Me.Picture1.ClientRectangle.Width
             Me.VScroll1.Visible = False
+            Me.VScroll1.Value = 0
         End If
 		
 		If OutWidth > 0 Then

@@ -593,8 +593,9 @@ Module VBAll
                         SetSelectCells(dgv, 1, C, ROW, C)
                     End If
                 Else
-                    If Y >= .GetCellDisplayRectangle(0, .FirstDisplayedScrollingRowIndex, False).Top Or _
-                        X >= .GetCellDisplayRectangle(.FirstDisplayedScrollingColumnIndex, 0, False).Left Then
+                    ' The first shown cell is measured, as row 0 or column 0 may be scrolled away.
+                    If Y >= .GetCellDisplayRectangle(.FirstDisplayedScrollingColumnIndex, .FirstDisplayedScrollingRowIndex, False).Top Or _
+                        X >= .GetCellDisplayRectangle(.FirstDisplayedScrollingColumnIndex, .FirstDisplayedScrollingRowIndex, False).Left Then
                         OkF = False
                         Exit Sub
                     Else
