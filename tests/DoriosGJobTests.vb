@@ -8,10 +8,7 @@ Public Class DoriosGJobTests
     Public Sub AnEmptyChapterRowAsksForItsNameAndCreatesItsFolder()
         Chap.Activate()
         SelectRow(Chap.DataGridView1, 5)
-        Answering(Sub() Chap.ChapSelect(), OnDialog:=Sub(D)
-                                                          CType(D, DoriosG.FormInputChapName).Text1.Text = "方程式"
-                                                          CType(D, DoriosG.FormInputChapName).btnOK.PerformClick()
-                                                      End Sub)
+        Answering(Sub() Chap.ChapSelect(), OnDialog:=NamingChapter("方程式"))
         Assert.Equal("方程式", DoriosG.DoriSub.Chapter(5).Name)
         Assert.True(Directory.Exists(Path.Combine(DBank, "CHAP" & DoriosG.DoriSub.Chapter(5).FileNo)))
         Assert.Contains("方程式", ReadSjis(Path.Combine(DBank, "CHAP.NAM")))
@@ -67,15 +64,7 @@ Public Class DoriosGJobTests
         Click(F.MenuExe, F.mnuDisplay, Sub(D)
                                            Shown1 = CType(D, DoriosG.FormDisp)
                                            D.Size = New Size(300, 200)
-                                           Try
-                                               For I As Integer = 1 To 300
-                                                   PreviewKey(Shown1.Picture1, Keys.Down)
-                                                   PreviewKey(Shown1.Picture1, Keys.Right)
-                                               Next
-                                               Ends = {Shown1.VScroll1.Value, Shown1.VScroll1.Maximum - Shown1.VScroll1.LargeChange + 1, Shown1.HScroll1.Value, Shown1.HScroll1.Maximum - Shown1.HScroll1.LargeChange + 1}
-                                           Catch ex As Exception
-                                               ' A value past Maximum throws, and Ends stays Nothing.
-                                           End Try
+                                           Ends = ArrowsToTheEnd(Shown1.Picture1, Shown1.VScroll1, Shown1.HScroll1)
                                            D.Close()
                                        End Sub)
         Assert.NotNull(Shown1)
@@ -150,10 +139,7 @@ Public Class DoriosGJobTests
         Assert.Equal("正負の数", DoriosG.DoriSub.Chapter(1).Name)
         Assert.Equal("文字式", DoriosG.DoriSub.Chapter(2).Name)
         SelectRow(Chap.DataGridView1, 40)
-        Answering(Sub() Chap.ChapSelect(), OnDialog:=Sub(D)
-                                                          CType(D, DoriosG.FormInputChapName).Text1.Text = "空の章"
-                                                          CType(D, DoriosG.FormInputChapName).btnOK.PerformClick()
-                                                      End Sub)
+        Answering(Sub() Chap.ChapSelect(), OnDialog:=NamingChapter("空の章"))
         Dim Folder As String = Path.Combine(DBank, "CHAP" & DoriosG.DoriSub.Chapter(40).FileNo)
         Assert.True(Directory.Exists(Folder))
         Chap.Activate()

@@ -70,6 +70,14 @@ Module DoriosGApp
                End Sub
     End Function
 
+    ''' <summary>Answers FormInputChapName with the chapter name Name.</summary>
+    Public Function NamingChapter(ByVal Name As String) As Action(Of Form)
+        Return Sub(D)
+                   CType(D, DoriosG.FormInputChapName).Text1.Text = Name
+                   CType(D, DoriosG.FormInputChapName).btnOK.PerformClick()
+               End Sub
+    End Function
+
     ''' <summary>Opens chapter ChapRow's section list with Enter and makes it the active window.</summary>
     Public Function OpenChapter(ByVal ChapRow As Integer) As DoriosG.FormSec
         Dim Chap = DForms.FormChap

@@ -40,15 +40,7 @@ Public Class TeprosDoriosTests
                                                S.ListChap.SelectedIndex = 1
                                                S.ListSec.SelectedIndex = 1
                                                S.Size = New Size(480, 170)
-                                               Try
-                                                   For I As Integer = 1 To 300
-                                                       PreviewKey(S.Picture1, Keys.Down)
-                                                       PreviewKey(S.Picture1, Keys.Right)
-                                                   Next
-                                                   Ends = {S.VScroll1.Value, S.VScroll1.Maximum - S.VScroll1.LargeChange + 1, S.HScroll1.Value, S.HScroll1.Maximum - S.HScroll1.LargeChange + 1}
-                                               Catch ex As Exception
-                                                   ' A value past Maximum throws, and Ends stays Nothing.
-                                               End Try
+                                               Ends = ArrowsToTheEnd(S.Picture1, S.VScroll1, S.HScroll1)
                                                D.Close()
                                            End Sub)
         Assert.NotNull(Ends)

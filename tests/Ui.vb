@@ -141,10 +141,23 @@ Module Ui
         GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(C, {New KeyEventArgs(Key)})
     End Sub
 
-    ''' <summary>Presses a key on a control, as its PreviewKeyDown handlers receive it.</summary>
-    Public Sub PreviewKey(ByVal C As Control, ByVal Key As Keys)
-        GetType(Control).GetMethod("OnPreviewKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(C, {New PreviewKeyDownEventArgs(Key)})
-    End Sub
+    ''' <summary>
+    ''' Presses Down and Right on Picture, as its PreviewKeyDown handlers receive them, until the
+    ''' bars can go no further. Gives each bar's value and the last value it can reach (V, its
+    ''' end, H, its end), or Nothing when a key sets a value past Maximum, which throws.
+    ''' </summary>
+    Public Function ArrowsToTheEnd(ByVal Picture As Control, ByVal V As ScrollBar, ByVal H As ScrollBar) As Integer()
+        Dim OnPreviewKeyDown = GetType(Control).GetMethod("OnPreviewKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance)
+        Try
+            For I As Integer = 1 To 300
+                OnPreviewKeyDown.Invoke(Picture, {New PreviewKeyDownEventArgs(Keys.Down)})
+                OnPreviewKeyDown.Invoke(Picture, {New PreviewKeyDownEventArgs(Keys.Right)})
+            Next
+        Catch ex As TargetInvocationException
+            Return Nothing
+        End Try
+        Return {V.Value, V.Maximum - V.LargeChange + 1, H.Value, H.Maximum - H.LargeChange + 1}
+    End Function
 
     ''' <summary>
     ''' Presses a shortcut key in control C as a user does: Ctrl goes down first, then the key
