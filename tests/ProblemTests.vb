@@ -20,8 +20,9 @@ Public Class ProblemTests
 
     <Fact>
     Public Sub ImaginaryRootsCoefficientsOfOneAndPictureNamesAreMadeRight()
-        ' √-1·√-1 = -1.
+        ' √-1·√-1 = -1, and √-2/√-8 = √(2/8) = 1/2.
         Assert.Equal("-1", Make("", "x", "[R(-1)*R(-1)]")(11))
+        Assert.Equal("1/2", Make("", "x", "[R(-2)/R(-8)]")(11))
         ' A coefficient of 1 before a two-character variable leaves the variable alone.
         Assert.Equal("`x", Make("", "{a=1}a", "[a]`x")(11))
         ' A picture name with no "(" after it ends with the line.

@@ -1312,7 +1312,10 @@ Module DoriEval
                 If StA(P1, R1) Then
                     ' √Rt(R1)/√Rt(R2) is simplified to (B/C)√Rt(R). Example 3/(2√2): √1/√2 =
                     ' (1/2)√2, so the coefficient is (3/2)·(1/2) and the result is (3/4)√2.
-                    C1 = Rt(R1) : C2 = Rt(R2) : SimplicateR() : B = C1 : C = C2
+                    C1 = Rt(R1) : C2 = Rt(R2)
+                    ' √-a/√-b = √a/√b.
+                    If C1 < 0 And C2 < 0 Then C1 = -C1 : C2 = -C2
+                    SimplicateR() : B = C1 : C = C2
                     LoadVal2()      ';Load value of p0 and p1
                     If B1 Then
                         C1 = A1 * B2 : C2 = A2 * B1
