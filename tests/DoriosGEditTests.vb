@@ -83,7 +83,7 @@ Public Class DoriosGEditTests
         Assert.Contains("累乗と指数", ReadSjis(Path.Combine(DBank, "CHAP1", "PAT.NAM")))
         SelectRow(Chap.DataGridView1, 2)
         For Each Name1 In {"文字と式", "文字式"}
-            Click(F.MenuEdit, F.mnuRename, NamingChapter(Name1))
+            Click(F.MenuEdit, F.mnuRename, Naming(Name1))
             Assert.Equal(Name1, DoriosG.DoriSub.Chapter(2).Name)
             Assert.Equal(Name1, Chap.DataGridView1.Rows(1).Cells(0).Value)
         Next

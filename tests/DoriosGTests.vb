@@ -62,19 +62,14 @@ Module DoriosGApp
         Return DForms.FormMain
     End Function
 
-    ''' <summary>Answers FormInputSecName with the section name Name.</summary>
+    ''' <summary>
+    ''' Answers the section-name or the chapter-name dialog (FormInputSecName, FormInputChapName),
+    ''' which both have Text1 and btnOK, with the name Name.
+    ''' </summary>
     Public Function Naming(ByVal Name As String) As Action(Of Form)
         Return Sub(D)
-                   CType(D, DoriosG.FormInputSecName).Text1.Text = Name
-                   CType(D, DoriosG.FormInputSecName).btnOK.PerformClick()
-               End Sub
-    End Function
-
-    ''' <summary>Answers FormInputChapName with the chapter name Name.</summary>
-    Public Function NamingChapter(ByVal Name As String) As Action(Of Form)
-        Return Sub(D)
-                   CType(D, DoriosG.FormInputChapName).Text1.Text = Name
-                   CType(D, DoriosG.FormInputChapName).btnOK.PerformClick()
+                   D.Controls("Text1").Text = Name
+                   CType(D.Controls("btnOK"), Button).PerformClick()
                End Sub
     End Function
 

@@ -19,7 +19,7 @@ Public Class DoriosGToolTests
         ' copy: the empty chapter is gone from the list too.
         Chap.Activate()
         SelectRow(Chap.DataGridView1, 9)
-        Answering(Sub() Chap.ChapSelect(), OnDialog:=NamingChapter("空の章"))
+        Answering(Sub() Chap.ChapSelect(), OnDialog:=Naming("空の章"))
         Chap.Activate()
         SelectRow(Chap.DataGridView1, 9)
         Chap.DataGridView1.Rows(9).Cells(0).Selected = True
