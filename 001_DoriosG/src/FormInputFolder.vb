@@ -5,7 +5,7 @@ Friend Class FormInputFolder
     ''' <summary>
     ''' Reads PP, FA and FB; PP = 1 words the labels as a copy, and any other value as a move.
     ''' </summary>
-    Private Sub FormInpDir2_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
+    Private Sub FormInputFolder_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
         LoadForm(Me, Nothing)
         Dim MM As String
         If PP = 1 Then
@@ -23,11 +23,11 @@ Friend Class FormInputFolder
     ''' Every way of closing clears OkF, including Esc and the title-bar button, so a flag left True
     ''' by a folder browse never counts as OK.
     ''' </summary>
-    Private Sub FormInpDir2_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
+    Private Sub FormInputFolder_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         OkF = False
     End Sub
 
-    Private Sub FormInpDir2_FormClosed(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
+    Private Sub FormInputFolder_FormClosed(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
         SaveForm(Me, Nothing)
     End Sub
 

@@ -1,7 +1,7 @@
 Friend Class FormInputSecName
 	Inherits System.Windows.Forms.Form
 
-	Private Sub FormInputSName_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
+	Private Sub FormInputSecName_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
 		LoadForm(Me, Nothing)
         ' Replacing the designer text raises TextChanged, so an empty SecName disables OK from the
         ' start.
@@ -10,11 +10,11 @@ Friend Class FormInputSecName
         Text2.Text = SecGrade
 	End Sub
 
-	Private Sub FormInputSName_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+	Private Sub FormInputSecName_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 		OkF = False
 	End Sub
 
-    Private Sub FormInputSName_FormClosed(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+    Private Sub FormInputSecName_FormClosed(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
 		SaveForm(Me, Nothing)
 	End Sub
 

@@ -53,7 +53,7 @@ Friend Class FormPat
 		End Select
 	End Sub
 	
-	Private Sub FormEditTTD_FormClosing(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+	Private Sub FormPat_FormClosing(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 		If WriteF Then
 			Dim F1 As New FormPatEnd
 			F1.ShowDialog

@@ -11,7 +11,7 @@ Friend Class FormSelectPNo
         CN = 0
         Array.Clear(CF, 0, CF.Length)
     End Sub
-    Private Sub FormSElectPNo_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub FormSelectPNo_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         OkF = False
     End Sub
     Private Sub FormSelectPNo_FormClosed(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
