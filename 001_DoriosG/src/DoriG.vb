@@ -50,9 +50,8 @@ Module DoriG
                 Dim S As String = Pro(i + 10)
                 MakeAnswer(S)
                 StartExp("【答え】" & S)
-                ' MReplace is 20, so this reads the hint slot at i + 20. Answers sit at i + 10 and
-                ' solutions at i + 30.
-                S = Pro(i + MReplace)
+                ' Hints sit at i + 20, between the answers at i + 10 and the solutions at i + 30.
+                S = Pro(i + 20)
                 If S > "" Then StartExp("【ヒント】$" & S)
                 S = Pro(i + 30)
                 If S > "" Then StartExp("【解答】$" & S)
@@ -151,10 +150,10 @@ Label20:
     End Sub
 
     Public Sub ProCopy(ByRef SW As Integer)
-        Dim ChapA(80), ChapB(80) As ChapterType
-        Dim FileNoA(80), FileNoB(80) As Integer
-        Dim SecA(80, 80), SecB(80, 80) As SectionType
-        Dim FileNoSA(80, 80), FileNoSB(80, 80) As Integer
+        Dim ChapA(MC), ChapB(MC) As ChapterType
+        Dim FileNoA(MC), FileNoB(MC) As Integer
+        Dim SecA(MC, MS), SecB(MC, MS) As SectionType
+        Dim FileNoSA(MC, MS), FileNoSB(MC, MS) As Integer
         Dim Msg As String
         Dim CaptionText As String
         Dim i, ChapNoA, ChapNoB As Integer
@@ -194,7 +193,7 @@ Label20:
         ' An empty target chapter gets the first free file number and a folder named after it. It
         ' takes the source chapter's name and its index is saved.
         If ChapB(ChapNoB).Name = "" Then
-            For i = 1 To 80
+            For i = 1 To MC
                 If FileNoB(i) = 0 Then Exit For
             Next
             ChapB(ChapNoB).FileNo = i
@@ -222,7 +221,7 @@ Label20:
 
         ' Aborts silently on a reversed range or when the target run would pass slot 80. For
         ' example, sections 3 to 7 placed at 78 need slots 78 to 82, so nothing happens.
-        If SecNo1 > SecNo2 Or (SecNoB + SecNo2 - SecNo1) > 80 Then Exit Sub
+        If SecNo1 > SecNo2 Or (SecNoB + SecNo2 - SecNo1) > MS Then Exit Sub
 
         For SecNoA = SecNo1 To SecNo2
             ' An empty source slot clears the matching target slot and frees its file number, so
@@ -237,7 +236,7 @@ Label20:
             ' A new target slot takes the lowest free file number and marks it used before any
             ' later slot picks one.
             If SecB(ChapNoB, SecNoB).Name = "" Then
-                For i = 1 To 80
+                For i = 1 To MS
                     If FileNoSB(ChapNoB, i) = 0 Then Exit For
                 Next
                 FileNoSB(ChapNoB, i) = 1
@@ -291,7 +290,7 @@ NextSecNo:
                 .Items.Clear()
                 ' All 80 slots are listed, including empty ones, so list position matches the
                 ' chapter number.
-                For i = 1 To 80
+                For i = 1 To MC
                     .Items.Add(FNListChap(i, A(i)))
                 Next
                 ' Converts the 1-based PP into a 0-based list index, so PP must be 1 to 80.
@@ -313,7 +312,7 @@ NextSecNo:
             .Text = "第" & Mid(Str(ChapNo), 2) & "章  " & ChapName
             With .List1
                 .Items.Clear()
-                For i = 1 To 80
+                For i = 1 To MS
                     .Items.Add(FNListSec(i, A(ChapNo, i)))
                 Next
                 .SelectedIndex = PP - 1

@@ -21,7 +21,7 @@ Friend Class FormChap
         ' The width of "AA" minus the width of "A" gives one character's advance without the
         ' padding MeasureString adds. At 7 px the default header width is 8 * 7 + 2 = 58.
         Dim MaxW As Single = (Me.CreateGraphics.MeasureString("AA", DataGridView1.Font)).Width - (Me.CreateGraphics.MeasureString("A", DataGridView1.Font)).Width
-        DataGridView1.RowCount = 80
+        DataGridView1.RowCount = MC
         DataGridView1.ColumnCount = 1
         DataGridView1.RowHeadersWidth = GetKeyInt(Me.Name, "ColWidth0", CInt(8 * MaxW + 2))
 
@@ -178,7 +178,7 @@ Friend Class FormChap
 
                 StRow = C1
                 EdRow = C1 + MaxRow - 1
-                If EdRow > 80 Then EdRow = 80
+                If EdRow > MS Then EdRow = MS
 
                 Col = 0
                 For J = StCol To EdCol
@@ -195,7 +195,7 @@ Friend Class FormChap
 
                 ' The page order runs down all 80 sections of the current chapters first, then
                 ' moves across to the next group of chapters.
-                If EdRow < 80 Then
+                If EdRow < MS Then
                     C1 = C1 + MaxRow
                     PrinterObject.HasMorePages = True
                 Else
@@ -215,7 +215,7 @@ Friend Class FormChap
                     For I = R1 To R2
                         If Chapter(I).Name > "" Then
                             Call LoadSecName(I)
-                            For K = 1 To 80
+                            For K = 1 To MS
                                 If Section(I, K).Name > "" Then
                                     MaxN = MaxN + 1
                                     F(MaxN) = I
@@ -262,7 +262,7 @@ Friend Class FormChap
                     For I = R1 To R2
                         If Chapter(I).Name > "" Then
                             Call LoadSecName(I)
-                            For K = 1 To 80
+                            For K = 1 To MS
                                 If Section(I, K).Name > "" Then
                                     MaxN = MaxN + 1
                                     F(MaxN) = I
@@ -306,7 +306,7 @@ Friend Class FormChap
 
     Public Sub SetChapName()
         Dim I As Integer
-        For I = 1 To 80
+        For I = 1 To MC
             Call SetChapName1(I)
         Next
     End Sub
@@ -332,7 +332,7 @@ Friend Class FormChap
                 DataGridView1.Focus()
                 Exit Sub
             End If
-            For K = 1 To 80
+            For K = 1 To MC
                 ' The first free file slot becomes the new chapter's folder number.
                 If CF(K) = 0 Then Exit For
             Next
@@ -364,7 +364,7 @@ Friend Class FormChap
         Dim LoadF As Boolean
         Dim ErrF As Boolean
 
-        ErrF = False : LoadF = False : ReDim Ch2(80)
+        ErrF = False : LoadF = False : ReDim Ch2(MC)
 
         Try
 
@@ -397,12 +397,12 @@ Friend Class FormChap
                             ' then write the block back. The row count does not change, so no
                             ' space check is needed.
                             J = PA
-                            For I = PB + 1 To 80
+                            For I = PB + 1 To MC
                                 Call CopyChapterType(Chapter(I), Chapter(J))
                                 J = J + 1
                             Next
-                            J = 80
-                            For I = 80 - LenC To C1 Step -1
+                            J = MC
+                            For I = MC - LenC To C1 Step -1
                                 Call CopyChapterType(Chapter(I), Chapter(J))
                                 J = J - 1
                             Next
@@ -418,8 +418,8 @@ Friend Class FormChap
                             For I = PA To PB
                                 Call CopyChapterType(Chapter(I), Ch2(I))
                             Next
-                            J = 80
-                            For I = 80 - LenC To C1 Step -1
+                            J = MC
+                            For I = MC - LenC To C1 Step -1
                                 Call CopyChapterType(Chapter(I), Chapter(J))
                                 J = J - 1
                             Next
@@ -428,10 +428,9 @@ Friend Class FormChap
                             For J = PA To PB
                                 Call CopyChapterType(Ch2(J), Chapter(I))
                                 If Ch2(J).Name > "" Then
-                                    M = M
                                     ' M is not reset inside the loop, so the search for a free
                                     ' file slot continues from the slot just taken.
-                                    Do While M <= 80
+                                    Do While M <= MC
                                         If CF(M) = 0 Then Exit Do
                                         M = M + 1
                                     Loop
@@ -451,7 +450,7 @@ Friend Class FormChap
                     For I = C1 To C2
                         Call LoadSecName(I)
                         M1 = 0
-                        For J = 1 To 80
+                        For J = 1 To MS
                             ' A chapter with any named section is kept. OK moves on to the next
                             ' selected chapter, and Cancel stops the delete after the chapters
                             ' already deleted are shown and marked for saving.
@@ -484,8 +483,8 @@ Friend Class FormChap
                     ' The bottom LenC rows must be empty, because inserting blank rows pushes them
                     ' out.
                     If CheckSpace(LenC) = 0 Then Exit Sub
-                    J = 80
-                    For I = 80 - LenC To C1 Step -1
+                    J = MC
+                    For I = MC - LenC To C1 Step -1
                         Call CopyChapterType(Chapter(I), Chapter(J))
                         J = J - 1
                     Next
@@ -502,11 +501,11 @@ Friend Class FormChap
                         If Chapter(I).Name > "" Then Exit Sub
                     Next
                     J = C1
-                    For I = C2 + 1 To 80
+                    For I = C2 + 1 To MC
                         Call CopyChapterType(Chapter(I), Chapter(J))
                         J = J + 1
                     Next
-                    For I = 80 - LenC + 1 To 80
+                    For I = MC - LenC + 1 To MC
                         Call CopyChapterType(Chapter(0), Chapter(I))
                     Next
                     ErrF = True : LoadF = True
@@ -514,10 +513,10 @@ Friend Class FormChap
 
                 Case 13 ' 検索（上に）
                     PW = 1
-                    Call FindWord(C1, C2, 1, 80)
+                    Call FindWord(C1, C2, 1, MS)
                 Case 14 ' 検索（下に）
                     PW = 2
-                    Call FindWord(C1, C2, 1, 80)
+                    Call FindWord(C1, C2, 1, MS)
                 Case 16 ' 手入力
                     I = C1
                     If Chapter(I).Name > "" Then
@@ -546,7 +545,7 @@ Friend Class FormChap
             End If
 
         Catch
-            MsgBox(ErrorToString(Err.Number), 48, "エラーメッセージ")
+            MsgBox(ErrorToString(Err.Number), MsgBoxStyle.Exclamation, "エラーメッセージ")
         End Try
     End Sub
 
@@ -555,7 +554,7 @@ Friend Class FormChap
     ''' </summary>
     Private Function CheckSpace(ByRef K As Integer) As Integer
         Dim I As Integer
-        For I = 80 - K + 1 To 80
+        For I = MC - K + 1 To MC
             If Chapter(I).Name > "" Then
                 Return 0
             End If

@@ -211,17 +211,14 @@ Friend Class FormDisp
     ''' top-left corner.
     ''' </summary>
     Private Sub Picture1_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Picture1.Paint
-        Dim StartX As Integer, StartY As Integer, STABX As Integer, STABY As Integer
+        Dim StartX As Integer, StartY As Integer
 
         If Bitmap1 Is Nothing Then Exit Sub
 
         StartX = HScroll1.Value * ScrollX
         StartY = VScroll1.Value * ScrollY
 
-        STABX = StartX
-        STABY = StartY
-
-        Dim SrcRect As Rectangle = New Rectangle(STABX, STABY, Picture1.Width, Picture1.Height)
+        Dim SrcRect As Rectangle = New Rectangle(StartX, StartY, Picture1.Width, Picture1.Height)
         e.Graphics.DrawImage(Bitmap1, 0, 0, SrcRect, GraphicsUnit.Pixel)
 
     End Sub

@@ -20,24 +20,23 @@ Friend Class FormFileNo
             .ColumnCount = 2
 
             ' ColWidth0 holds the row header width and ColWidth1 and ColWidth2 the two columns;
-            ' the closing handler writes the same keys. Mid$ drops the leading space Str gives a
-            ' positive number.
-            .RowHeadersWidth = GetKeyInt((Me.Name), "ColWidth0", CInt(8 * MG + 2))
-            .Columns(0).Width = GetKeyInt((Me.Name), "ColWidth" & Mid$(Str(1), 2), CInt(20 * MG))
-            .Columns(1).Width = GetKeyInt((Me.Name), "ColWidth" & Mid$(Str(2), 2), CInt(15 * MG))
+            ' the closing handler writes the same keys.
+            .RowHeadersWidth = GetKeyInt(Me.Name, "ColWidth0", CInt(8 * MG + 2))
+            .Columns(0).Width = GetKeyInt(Me.Name, "ColWidth1", CInt(20 * MG))
+            .Columns(1).Width = GetKeyInt(Me.Name, "ColWidth2", CInt(15 * MG))
             .Columns(0).SortMode = DataGridViewColumnSortMode.NotSortable
             .Columns(1).SortMode = DataGridViewColumnSortMode.NotSortable
 
             Select Case FormNo
-                Case 1
+                Case cFormChap
                     Text = ProbPath
-                    .RowCount = 80
+                    .RowCount = MC
                     .TopLeftHeaderCell.Value = "NO"
                     .Columns(0).HeaderCell.Value = "章名"
                     .Columns(1).HeaderCell.Value = "フォルダー名"
 
                     ' Chapters are numbered from 1 and grid rows from 0.
-                    For I = 1 To 80
+                    For I = 1 To MC
                         .Rows(I - 1).HeaderCell.Value = I.ToString
                         .Rows(I - 1).Cells(0).Value = Chapter(I).Name
                         ' A file number of zero or less leaves the folder cell blank.
@@ -46,15 +45,15 @@ Friend Class FormFileNo
                         End If
                     Next I
 
-                Case 2
+                Case cFormSec
 
                     Text = "第" & Mid$(Str(ChapNo), 2) & "章  " & Chapter(ChapNo).Name
-                    .RowCount = 80
+                    .RowCount = MS
                     .TopLeftHeaderCell.Value = "NO"
                     .Columns(0).HeaderCell.Value = "節名"
                     .Columns(1).HeaderCell.Value = "ファイル名"
 
-                    For I = 1 To 80
+                    For I = 1 To MS
                         .Rows(I - 1).HeaderCell.Value = I.ToString
                         .Rows(I - 1).Cells(0).Value = Section(ChapNo, I).Name
                         If Section(ChapNo, I).FileNo > 0 Then
@@ -71,9 +70,9 @@ Friend Class FormFileNo
         Dim I As Integer
 
         SaveForm(Me, Nothing)
-        SetKeyInt(Me.Name, "ColWidth0", (DataGridView1.RowHeadersWidth))
+        SetKeyInt(Me.Name, "ColWidth0", DataGridView1.RowHeadersWidth)
         For I = 1 To 2
-            SetKeyInt(Me.Name, "ColWidth" & Mid$(Str(I), 2), (DataGridView1.Columns(I - 1).Width))
+            SetKeyInt(Me.Name, "ColWidth" & Mid$(Str(I), 2), DataGridView1.Columns(I - 1).Width)
         Next I
     End Sub
 

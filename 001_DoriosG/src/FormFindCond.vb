@@ -128,11 +128,11 @@ Friend Class FormFindCond
 				Exit For
 			End If
 		Next 
-		If NFind < 20 Then
+		If NFind < MReplace Then
 			J = NFind
 			NFind = NFind + 1
 		Else
-			J = 19
+			J = MReplace - 1
 		End If
 		For I = J To 1 Step -1
 			WFind(I + 1) = WFind(I)
@@ -151,11 +151,11 @@ Friend Class FormFindCond
 					Exit For
 				End If
 			Next 
-			If NReplace < 20 Then
+			If NReplace < MReplace Then
 				J = NReplace
 				NReplace = NReplace + 1
 			Else
-				J = 19
+				J = MReplace - 1
 			End If
 			For I = J To 1 Step -1
 				WReplace(I + 1) = WReplace(I)

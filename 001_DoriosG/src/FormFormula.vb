@@ -121,7 +121,7 @@ Friend Class FormFormula
 	
     Private Sub Text1_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text1.KeyPress
 		Dim KeyAscii As Integer = Asc(eventArgs.KeyChar)
-		If KeyAscii = 27 Then 'MODIFY:V2.1.3
+		If KeyAscii = Keys.Escape Then 'MODIFY:V2.1.3
 			Close()
 		Else
 			TextKeyPress(KeyAscii)

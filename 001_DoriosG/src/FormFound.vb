@@ -124,7 +124,6 @@ Partial Friend Class FormFound
         Dim W_CNT0 As Integer
         Dim W_CNT1 As Integer
         Dim W_CNT2 As Integer
-        Dim W_CNT9 As Integer
         Dim StartRow As Integer
         Dim EndRow As Integer
         ' PW 1 means search. Any other value replaces.
@@ -142,7 +141,6 @@ Partial Friend Class FormFound
         FWord = DoriG.FWord
         If FWord = "" Then Exit Sub
         RWord = DoriG.RWord
-        W_CNT9 = 0
         ' Cancelling uses Exit For, so the loop still reaches the lines that close FormFinding and
         ' enable this form again.
         Me.Enabled = False '自身を使用禁止
@@ -186,7 +184,6 @@ Partial Friend Class FormFound
                     ' A section is saved only when at least one replacement was made.
                     If W_CNT1 > 0 Then
                         Call SavePat(W_ChapNo, W_SecNo)
-                        W_CNT9 = W_CNT9 + W_CNT1
                     End If
             End Select
         Next

@@ -29,7 +29,7 @@ Friend Class FormNameList
 
         Dim S0 As String = ""
         ' Reference counts per formula index, used only when MenuP is 4.
-        Dim CF(800) As Integer
+        Dim CF(MFormula) As Integer
 
         Dim PatStr As String
         Dim Nm As String
@@ -66,12 +66,12 @@ Friend Class FormNameList
                 CancelF = False
                 FormFinding.Text = "検索中"
                 FormFinding.Show()
-                For Fp = 1 To 80
+                For Fp = 1 To MC
                     If CancelF Then Exit For
 
                     If Chapter(Fp).Name > "" Then
                         LoadSecName(Fp)
-                        For K = 1 To 80
+                        For K = 1 To MS
                             ' Pending window messages are processed once per section, so CancelF
                             ' can change while the scan runs.
                             System.Windows.Forms.Application.DoEvents()
@@ -169,7 +169,7 @@ Friend Class FormNameList
     Public Sub MenuPic(ByRef MenuP As Integer)
 
         Dim S0 As String = ""
-        Dim CF(500) As Integer
+        Dim CF(MPic) As Integer
 
         Dim PatStr As String
         Dim Nm As String
@@ -204,12 +204,12 @@ Friend Class FormNameList
                 CancelF = False
                 FormFinding.Text = "検索中"
                 FormFinding.Show()
-                For Fp = 1 To 80
+                For Fp = 1 To MC
                     If CancelF Then Exit For
 
                     If Chapter(Fp).Name > "" Then
                         LoadSecName(Fp)
-                        For K = 1 To 80
+                        For K = 1 To MS
                             System.Windows.Forms.Application.DoEvents()
                             If CancelF Then Exit For
 

@@ -194,154 +194,152 @@ Friend Class FormPat
 
 #Region "編集メニュー処理"
 	Public Sub DoPat(ByRef Index As Integer)
-		With Text1
-			Select Case Index
-			Case 1 'Undo
-				UnDo()
-			Case 2 'ReDo
-				ReDo()
-			Case Is < 9, 12, Is > 14 '切り取り、貼り付け
-				DoEdit(Index)
-			Case 9 '繰り下げ
-				GetPat
-				If PP<0 Then Exit Sub
-				PW=1
-				Dim F1 As New FormSelectPNo
-				F1.Text= "繰り下げ"
-				F1.ShowDialog
-				If Not OkF Then Exit Sub
-				' Problem n occupies rows 4n-2 to 4n+1. Problem 1 uses rows 2 to 5 and problem 10
-				' uses rows 38 to 41; rows 0, 1, 42 and 43 belong to no problem.
-				Dim P0 As Integer = PNo1*4-2
-				Dim PT As String = ""
-				' The last block would be pushed off the end, so its four rows are saved,
-				' separated by Chr(10), for undo.
-				For P1 As Integer = 38 To 41
-					PT=PT & Pat(P1) & Chr(10)
-				Next P1
-				' Rows are copied from the bottom upwards so that no source row is overwritten
-				' before it has been moved.
-				For P1 As Integer = 37 To P0 Step -1
-					Pat(P1+4)=Pat(P1)
-				Next P1
-				For P1 As Integer = P0 To P0+3
-					Pat(P1)=""
-				Next P1
-				SetDo(4,P0,PT,"")
-				DispList
-			Case 10 '繰り上げ
-				GetPat
-				If PP<0 Then Exit Sub
-				PW=1
-				Dim F1 As New FormSelectPNo
-				F1.Text= "繰り上げ"
-				F1.ShowDialog
-				If Not OkF Then Exit Sub
-				Dim P0 As Integer = PNo1*4-2
-				Dim PT As String = ""
-				For P1 As Integer = P0 To P0+3
-					PT=PT & Pat(P1) & Chr(10)
-				Next P1
-				' Rows are copied from the top downwards here, the reverse of the shift-down
-				' order, for the same reason.
-				For P1 As Integer = P0 To 37
-					Pat(P1)=Pat(P1+4)
-				Next P1
-				For P1 As Integer = 38 To 41
-					Pat(P1)=""
-				Next P1
-				SetDo(5,P0,PT,"")
-				DispList
-			Case 11 '交換
-				GetPat
-				If PP<0 Then Exit Sub
-				PW=2
-				Dim F1 As New FormSelectPNo
-				F1.Text= "交換"
-				F1.ShowDialog
-				If Not OkF Then Exit Sub
-				Dim P1 As Integer = PNo1*4-2
-				Dim P2 As Integer = PNo2*4-2
-				For P0 As Integer = 0 To 3
-					Swap(Pat(P1+P0),Pat(P2+P0))
-				Next P0
-				SetDo(6,P1,Mid(Str(P2),2),"")
-				DispList
-			Case 13  '検索
-				GetPat
-				If PP<0 Then Exit Sub
-				PW=1
-				Dim F1 As New FormFindCond
-				F1.ShowDialog
-				If Not OkF Then Exit Sub
-				Dim FW As String = FWord
-				If FW = "" Then Exit Sub
-                Dim WP As String = ""
-                For P As Integer = 0 To 43
-                    If PatF(P) Then
-                        PT = Pat(P)
-                        Dim C1 As Integer = InStr(PT, FW)
-                        If C1 > 0 Then WP = WP & LB(P) & ":" & PT & vbNewLine
-                    End If
-                Next P
-                With FormPatAux
-                    .Text = "検索：" & FW
-                    .Text1.Text = WP
-                    .Text1.SelectionStart = 0
-                    .Show()
-                End With
-            Case 14 '置換 -------
-                GetPat()
-                If PP < 0 Then Exit Sub
-                PW = 2
-                Dim F1 As New FormFindCond
-                F1.ShowDialog()
-                If Not OkF Then Exit Sub
-                Dim FW As String = FWord
-                If FW = "" Then Exit Sub
-                Dim RW As String = RWord
-                Dim Lf, Lr As Integer
-                Lf = Len(FW)
-                Lr = Len(RW)
-                ' Undo record layout, one item per vbLf: the find word and the replacement, then
-                ' for each changed row its index, its match count and its match positions.
-                Dim LT As String = FW & vbLf & RW & vbLf
-                Dim PN As String = ""
-                Dim CT As Integer = 0 'Count
-                For P As Integer = 0 To 43
-                    If PatF(P) Then
-                        PT = Pat(P)
-                        Dim N As Integer = 1
-                        Dim Q As Integer = 0
-                        Dim LineN As String = ""
-                        Do
-                            N = InStr(N, PT, FW)
-                            If N = 0 Then Exit Do
-                            PT = Microsoft.VisualBasic.Left(PT, N - 1) & RW & Mid(PT, N + Lf)
-                            LineN = LineN & Mid(Str(N),2) & vbLf
-                            ' The search resumes after the inserted replacement, so a replacement
-                            ' that contains the search word is not matched again. With "a"
-                            ' replaced by "aa", the loop would otherwise never end. Each recorded
-                            ' position is in the already-changed row.
-                            N = N + Lr 'ここがポイント！！
-                            Q = Q + 1
-                        Loop
-                        If Q > 0 Then 'パターンP行に置換文字を含む
-                            CT = CT + 1 '置換する行の数を計算
-                            PN = PN & LB(P) & ":" & Pat(P) & vbNewLine '置換する行のアドレスを記録
-                            Pat(P) = PT 'パターンに置換する
-                            LT = LT & Mid(Str(P), 2) & vbLf & Mid(Str(Q), 2) & vbLf & LineN
-                        End If
-                    End If
-                Next P
-                If CT > 0 Then 'Undo用データを保存 CT:何行置換するか LT:折り返し文字列，行数，位置
-                    ' For a replace, the position field of the record holds the number of changed
-                    ' rows.
-                    SetDo(3, CT, LT, "")
-                    DispList()
+		Select Case Index
+		Case 1 'Undo
+			UnDo()
+		Case 2 'ReDo
+			ReDo()
+		Case Is < 9, 12, Is > 14 '切り取り、貼り付け
+			DoEdit(Index)
+		Case 9 '繰り下げ
+			GetPat
+			If PP<0 Then Exit Sub
+			PW=1
+			Dim F1 As New FormSelectPNo
+			F1.Text= "繰り下げ"
+			F1.ShowDialog
+			If Not OkF Then Exit Sub
+			' Problem n occupies rows 4n-2 to 4n+1. Problem 1 uses rows 2 to 5 and problem 10
+			' uses rows 38 to 41; rows 0, 1, 42 and 43 belong to no problem.
+			Dim P0 As Integer = PNo1*4-2
+			Dim PT As String = ""
+			' The last block would be pushed off the end, so its four rows are saved,
+			' separated by Chr(10), for undo.
+			For P1 As Integer = 38 To 41
+				PT=PT & Pat(P1) & Chr(10)
+			Next P1
+			' Rows are copied from the bottom upwards so that no source row is overwritten
+			' before it has been moved.
+			For P1 As Integer = 37 To P0 Step -1
+				Pat(P1+4)=Pat(P1)
+			Next P1
+			For P1 As Integer = P0 To P0+3
+				Pat(P1)=""
+			Next P1
+			SetDo(4,P0,PT,"")
+			DispList
+		Case 10 '繰り上げ
+			GetPat
+			If PP<0 Then Exit Sub
+			PW=1
+			Dim F1 As New FormSelectPNo
+			F1.Text= "繰り上げ"
+			F1.ShowDialog
+			If Not OkF Then Exit Sub
+			Dim P0 As Integer = PNo1*4-2
+			Dim PT As String = ""
+			For P1 As Integer = P0 To P0+3
+				PT=PT & Pat(P1) & Chr(10)
+			Next P1
+			' Rows are copied from the top downwards here, the reverse of the shift-down
+			' order, for the same reason.
+			For P1 As Integer = P0 To 37
+				Pat(P1)=Pat(P1+4)
+			Next P1
+			For P1 As Integer = 38 To 41
+				Pat(P1)=""
+			Next P1
+			SetDo(5,P0,PT,"")
+			DispList
+		Case 11 '交換
+			GetPat
+			If PP<0 Then Exit Sub
+			PW=2
+			Dim F1 As New FormSelectPNo
+			F1.Text= "交換"
+			F1.ShowDialog
+			If Not OkF Then Exit Sub
+			Dim P1 As Integer = PNo1*4-2
+			Dim P2 As Integer = PNo2*4-2
+			For P0 As Integer = 0 To 3
+				Swap(Pat(P1+P0),Pat(P2+P0))
+			Next P0
+			SetDo(6,P1,Mid(Str(P2),2),"")
+			DispList
+		Case 13  '検索
+			GetPat
+			If PP<0 Then Exit Sub
+			PW=1
+			Dim F1 As New FormFindCond
+			F1.ShowDialog
+			If Not OkF Then Exit Sub
+			Dim FW As String = FWord
+			If FW = "" Then Exit Sub
+            Dim WP As String = ""
+            For P As Integer = 0 To 43
+                If PatF(P) Then
+                    PT = Pat(P)
+                    Dim C1 As Integer = InStr(PT, FW)
+                    If C1 > 0 Then WP = WP & LB(P) & ":" & PT & vbNewLine
                 End If
-            End Select
-        End With
+            Next P
+            With FormPatAux
+                .Text = "検索：" & FW
+                .Text1.Text = WP
+                .Text1.SelectionStart = 0
+                .Show()
+            End With
+        Case 14 '置換 -------
+            GetPat()
+            If PP < 0 Then Exit Sub
+            PW = 2
+            Dim F1 As New FormFindCond
+            F1.ShowDialog()
+            If Not OkF Then Exit Sub
+            Dim FW As String = FWord
+            If FW = "" Then Exit Sub
+            Dim RW As String = RWord
+            Dim Lf, Lr As Integer
+            Lf = Len(FW)
+            Lr = Len(RW)
+            ' Undo record layout, one item per vbLf: the find word and the replacement, then
+            ' for each changed row its index, its match count and its match positions.
+            Dim LT As String = FW & vbLf & RW & vbLf
+            Dim PN As String = ""
+            Dim CT As Integer = 0 'Count
+            For P As Integer = 0 To 43
+                If PatF(P) Then
+                    PT = Pat(P)
+                    Dim N As Integer = 1
+                    Dim Q As Integer = 0
+                    Dim LineN As String = ""
+                    Do
+                        N = InStr(N, PT, FW)
+                        If N = 0 Then Exit Do
+                        PT = Microsoft.VisualBasic.Left(PT, N - 1) & RW & Mid(PT, N + Lf)
+                        LineN = LineN & Mid(Str(N),2) & vbLf
+                        ' The search resumes after the inserted replacement, so a replacement
+                        ' that contains the search word is not matched again. With "a"
+                        ' replaced by "aa", the loop would otherwise never end. Each recorded
+                        ' position is in the already-changed row.
+                        N = N + Lr 'ここがポイント！！
+                        Q = Q + 1
+                    Loop
+                    If Q > 0 Then 'パターンP行に置換文字を含む
+                        CT = CT + 1 '置換する行の数を計算
+                        PN = PN & LB(P) & ":" & Pat(P) & vbNewLine '置換する行のアドレスを記録
+                        Pat(P) = PT 'パターンに置換する
+                        LT = LT & Mid(Str(P), 2) & vbLf & Mid(Str(Q), 2) & vbLf & LineN
+                    End If
+                End If
+            Next P
+            If CT > 0 Then 'Undo用データを保存 CT:何行置換するか LT:折り返し文字列，行数，位置
+                ' For a replace, the position field of the record holds the number of changed
+                ' rows.
+                SetDo(3, CT, LT, "")
+                DispList()
+            End If
+        End Select
     End Sub
 
     Private Sub UnDo()
@@ -427,8 +425,8 @@ Friend Class FormPat
             ' A negated code marks the entry as undone, which makes it available to redo.
             DoNo(DataNo, IX) = -DoNo(DataNo, IX) 'Undo済みの印 -> Redo認可　
             IX = IX - 1
-            ' The history is a ring; stepping back below 0 wraps to 100.
-            If IX < 0 Then IX = 100
+            ' The history is a ring; stepping back below 0 wraps to DoMax.
+            If IX < 0 Then IX = DoMax
             DoIndex(DataNo) = IX
         End With
     End Sub
@@ -438,8 +436,8 @@ Friend Class FormPat
         Dim IX As Integer = DoIndex(DataNo)
         With Text1
             Dim ID As Integer = IX + 1 'Redoは ID をインクリメントすればよい
-            ' Stepping forward past 100 wraps to 0, as undo steps back from 0 to 100.
-            If ID > 100 Then ID = 0
+            ' Stepping forward past DoMax wraps to 0, as undo steps back from 0 to DoMax.
+            If ID > DoMax Then ID = 0
             PW = -DoNo(DataNo, ID) '一番おしまいに操作番号の正負を消去する
             If PW <= 0 Then Exit Sub
             IX = ID
@@ -541,47 +539,45 @@ Friend Class FormPat
     End Sub
 
     Public Sub MenuPrintDo() 'PrintDo
-        With Me
-            Select Case MenuNo
-                Case 3
-                    ' This is called once per page. PrintDoc holds the text still to print, and
-                    ' another page is requested while it is non-empty.
-                    If PrintDoc.Length > 0 Then
-                        PrintText(PrintDoc)
+        Select Case MenuNo
+            Case 3
+                ' This is called once per page. PrintDoc holds the text still to print, and
+                ' another page is requested while it is non-empty.
+                If PrintDoc.Length > 0 Then
+                    PrintText(PrintDoc)
+                Else
+                    PrintDoc = "第" & Mid(Str(ChapNo), 2) & "章 " & Chapter(ChapNo).Name & "  " & "第" & Mid(Str(SecNo), 2) & "節 " & Section(ChapNo, SecNo).Name & vbCrLf
+                    ' If text is selected, only the selection is printed; otherwise the whole
+                    ' text is printed.
+                    If Text1.SelectionLength = 0 Then
+                        PrintDoc = PrintDoc & Text1.Text
                     Else
-                        PrintDoc = "第" & Mid(Str(ChapNo), 2) & "章 " & Chapter(ChapNo).Name & "  " & "第" & Mid(Str(SecNo), 2) & "節 " & Section(ChapNo, SecNo).Name & vbCrLf
-                        ' If text is selected, only the selection is printed; otherwise the whole
-                        ' text is printed.
-                        If Text1.SelectionLength = 0 Then
-                            PrintDoc = PrintDoc & Text1.Text
-                        Else
-                            PrintDoc = PrintDoc & Text1.SelectedText
-                        End If
-                        ArrangeText(PrintDoc)
-                        PrintText(PrintDoc)
+                        PrintDoc = PrintDoc & Text1.SelectedText
                     End If
-                    If PrintDoc.Length > 0 Then
-                        PrinterObject.HasMorePages = True
-                    Else
-                        PrinterObject.HasMorePages = False
-                    End If
-                Case 4
-                    PW = 1
-                    If PrintDoc.Length > 0 Then
-                        PrintDo(PrintDoc)
-                    Else
-                        SecName = Section(ChapNo, SecNo).Name
-                        SecGrade = Section(ChapNo, SecNo).Grade
-                        PrintPro(ChapNo, SecNo)
-                        PrintDo(PrintDoc)
-                    End If
-                    If PrintDoc.Length > 0 Then
-                        PrinterObject.HasMorePages = True
-                    Else
-                        PrinterObject.HasMorePages = False
-                    End If
-            End Select
-        End With
+                    ArrangeText(PrintDoc)
+                    PrintText(PrintDoc)
+                End If
+                If PrintDoc.Length > 0 Then
+                    PrinterObject.HasMorePages = True
+                Else
+                    PrinterObject.HasMorePages = False
+                End If
+            Case 4
+                PW = 1
+                If PrintDoc.Length > 0 Then
+                    PrintDo(PrintDoc)
+                Else
+                    SecName = Section(ChapNo, SecNo).Name
+                    SecGrade = Section(ChapNo, SecNo).Grade
+                    PrintPro(ChapNo, SecNo)
+                    PrintDo(PrintDoc)
+                End If
+                If PrintDoc.Length > 0 Then
+                    PrinterObject.HasMorePages = True
+                Else
+                    PrinterObject.HasMorePages = False
+                End If
+        End Select
     End Sub
 #End Region
 
@@ -673,7 +669,7 @@ Private Sub WritePat()
 		Do
 			If SF(ChapNo,SecN)=0 Then Exit Do
 			SecN=SecN+1
-		Loop Until SecN> 80
+		Loop Until SecN> MS
 		Section(ChapNo, SecNo).FileNo =SecN
 		SF(ChapNo,SecN)=1
 	End If
@@ -683,7 +679,7 @@ Private Sub WritePat()
 	Do		
 		If Pat(P*4-2)= "" Then Exit Do
 		P=P+1
-	Loop Until P>10
+	Loop Until P>MPro
 	P=P-1
 	SavePat(ChapNo, SecNo)
 	If Not(Section(ChapNo, SecNo).Name = SecName And Section(ChapNo, SecNo).Grade=SecGrade And section(ChapNo, SecNo).ProN= P) Then

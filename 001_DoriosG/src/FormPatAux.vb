@@ -10,7 +10,7 @@ Friend Class FormPatAux
 		'------------------------------------
 		LoadForm(Me)
 		'------------------------------------
-		SetTextFont((Text1)) 
+		SetTextFont(Text1)
 		LoadF = True
 	End Sub
 	Private Sub FormPatAux_FormClosed(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed

@@ -1,6 +1,4 @@
 Imports System.IO
-Imports System.Math
-Imports VB = Microsoft.VisualBasic
 Friend Class FormSec
     Public LoadF As Boolean
 
@@ -36,7 +34,7 @@ Friend Class FormSec
             ' that MeasureString adds, leaving the width of one character.
             W00 = Me.CreateGraphics.MeasureString("AA", .Font).Width - Me.CreateGraphics.MeasureString("A", .Font).Width
             ' There is one row per section number, 1 to 80.
-            .RowCount = 80
+            .RowCount = MS
             .ColumnCount = 1
             .RowHeadersWidth = GetKeyInt(Me.Name, "ColWidth0", 8 * W00 + 2)
             .Columns(0).AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
@@ -109,8 +107,7 @@ Friend Class FormSec
     Public Sub MenuPrintDo()
         ' These values persist between calls, one call per printed page. PageNo = 1 resets them.
         Static SelFrom, SelTo As Integer
-        Static Sec(80) As Integer
-        Static SecPos(80) As Integer
+        Static SecPos(MS) As Integer
         Dim Sk, Sl, Si, SPos As Integer
         Dim J, u, pg As Integer
 
@@ -224,7 +221,7 @@ Friend Class FormSec
         Dim SPos, SDest, Cv As Integer
         Dim J, SU, SV, SSU, SSV, SW As Integer
         Dim Ref As Boolean
-        Dim SS(80) As SectionType
+        Dim SS(MS) As SectionType
         Dim td As String
         Dim toFile As String
         Dim SecW As FormInputSecName
@@ -265,15 +262,15 @@ Friend Class FormSec
                     ' This closes the gap left by the lifted block. The last SW rows keep
                     ' duplicates until the shift below overwrites them.
                     SSV = PA
-                    For SSU = PB + 1 To 80
+                    For SSU = PB + 1 To MS
                         Section(ChapA, SSV) = Section(ChapA, SSU)
                         SSV += 1
                     Next SSU
                     '後をずらし
-                    SSV = 80
+                    SSV = MS
                     ' Rows are shifted from the bottom upward so that no row is overwritten before
                     ' it has been copied. The last SW rows are pushed out.
-                    For SSU = 80 - SW To SU Step -1
+                    For SSU = MS - SW To SU Step -1
                         CopySectionType(Section(ChapB, SSU), Section(ChapB, SSV))
                         SSV -= 1
                     Next SSU
@@ -292,8 +289,8 @@ Friend Class FormSec
                         CopySectionType(Section(ChapA, SSU), SS(SSU))
                     Next SSU
                     '後をずらし
-                    SSV = 80
-                    For SSU = 80 - SW To SU Step -1
+                    SSV = MS
+                    For SSU = MS - SW To SU Step -1
                         CopySectionType(Section(ChapB, SSU), Section(ChapB, SSV))
                         SSV -= 1
                     Next SSU
@@ -305,7 +302,7 @@ Friend Class FormSec
                         CopySectionType(SS(SSU), Section(ChapB, SSV))
                         If SS(SSU).Name > "" Then
                             '存在するパターンをコピー
-                            For J = J To 80
+                            For J = J To MS
                                 If SF(ChapB, J) = 0 Then
                                     Exit For
                                 End If
@@ -337,12 +334,12 @@ Friend Class FormSec
                         Next
                         '後をずらし
                         SPos = PA
-                        For SSV = PB + 1 To 80
+                        For SSV = PB + 1 To MS
                             CopySectionType(Section(ChapA, SSV), Section(ChapA, SPos))
                             SPos += 1
                         Next SSV
                         'あき欄クリア
-                        For SDest = SPos To 80
+                        For SDest = SPos To MS
                             CopySectionType(Section(0, 0), Section(ChapA, SPos))
                             SPos += 1
                         Next SDest
@@ -381,8 +378,8 @@ Friend Class FormSec
                     Exit Sub
                 End If
                 '挿入位置から、右に移動
-                SSV = 80
-                For SSU = 80 - SW To SU Step -1
+                SSV = MS
+                For SSU = MS - SW To SU Step -1
                     CopySectionType(Section(Chap, SSU), Section(Chap, SSV))
                     SSV -= 1
                 Next SSU
@@ -402,11 +399,11 @@ Friend Class FormSec
                     End If
                 Next SSU
                 SSV = SU
-                For SSU = SV + 1 To 80
+                For SSU = SV + 1 To MS
                     CopySectionType(Section(Chap, SSU), Section(Chap, SSV))
                     SSV += 1
                 Next SSU
-                For SSU = 80 - SW + 1 To 80
+                For SSU = MS - SW + 1 To MS
                     CopySectionType(Section(0, 0), Section(Chap, SSU))
                 Next
                 Ref = True
@@ -446,12 +443,12 @@ Friend Class FormSec
     ''' </summary>
     Private Function CheckSpace(ByRef K As Integer) As Integer
         Dim I As Integer
-        For I = 80 - K + 1 To 80
+        For I = MS - K + 1 To MS
             If Section(Chap, I).Name > "" Then
-                Return (0)
+                Return 0
             End If
         Next I
-        Return (1)
+        Return 1
     End Function
 
     Public Sub SecStart()
@@ -494,7 +491,7 @@ Friend Class FormSec
 
     Private Sub SetSecName()
         Dim I As Integer
-        For I = 1 To 80
+        For I = 1 To MS
             SetSecName1(I)
         Next I
     End Sub

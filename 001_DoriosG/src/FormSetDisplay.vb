@@ -1,6 +1,5 @@
 Option Strict Off
 Option Explicit On
-Imports VB = Microsoft.VisualBasic
 Friend Class FormSetDisplay
     Inherits System.Windows.Forms.Form
     Public HelpNo As Integer
@@ -20,9 +19,9 @@ Friend Class FormSetDisplay
             ' Only DoriNo 1 and 2 show help. With 2, a nonzero HelpNo opens the equation screen
             ' page instead of the settings section.
             Select Case DoriNo
-                Case 1
+                Case cDoriosG
                     Help.ShowHelp(Me, HelpFile, HelpNavigator.Topic, "ツール.htm#数式画面の設定")
-                Case 2
+                Case cDoriosR
                     If HelpNo = 0 Then
                         Help.ShowHelp(Me, HelpFile, HelpNavigator.Topic, "ツール.htm#数式画面の設定")
                     Else
