@@ -109,20 +109,18 @@ Module DoriG
                                 For i = 0 To 43
                                     ' Patterns not selected in PatF are skipped. Exit For stops at
                                     ' the first hit, so a section is listed once.
-                                    If PatF(i) = False Then GoTo Label10
+                                    If PatF(i) = False Then Continue For
                                     If InStr(Pat(i), FindText) > 0 Then
                                         FormFound.AddList(ChapNo, SecNo)
                                         Exit For
                                     End If
-Label10:
                                 Next
                             Case 2
                                 For i = 0 To 43
-                                    If PatF(i) = False Then GoTo Label20
+                                    If PatF(i) = False Then Continue For
                                     R1 = 0
                                     ReplaceWord(Pat(i), FindText, ReplaceText, R1)
                                     k = k + R1
-Label20:
                                 Next
                                 ' A section is saved and listed only if at least one replacement
                                 ' happened in any selected pattern.

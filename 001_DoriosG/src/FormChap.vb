@@ -386,7 +386,7 @@ Friend Class FormChap
                     LenC = PB - PA + 1
                     Select Case EditCW
 
-                        Case 1 ' 行の交換
+                        Case 1 ' 行の移動
                             ' Closing the gap left by the block moves every later row up by LenC.
                             ' For PA=3, PB=4 and C1=10, the block lands at rows 8 and 9.
                             If C1 > PB Then C1 = C1 - LenC
@@ -494,7 +494,7 @@ Friend Class FormChap
                     ErrF = True : LoadF = True
                     EditCW = 0
 
-                Case 10 ' 行の切り取り
+                Case 10 ' 空白行の削除
                     For I = C1 To C2
                         ' Only blank rows are removed. If any selected row has a name, nothing
                         ' changes.
@@ -511,10 +511,10 @@ Friend Class FormChap
                     ErrF = True : LoadF = True
                     EditCW = 0
 
-                Case 13 ' 検索（上に）
+                Case 13 ' 検索
                     PW = 1
                     Call FindWord(C1, C2, 1, MS)
-                Case 14 ' 検索（下に）
+                Case 14 ' 置換
                     PW = 2
                     Call FindWord(C1, C2, 1, MS)
                 Case 16 ' 手入力

@@ -58,7 +58,7 @@ Partial Friend Class FormFound
 	
 	'一覧表をキーダウン
 	Private Sub FormFound_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
-		Dim KeyCode As Short = eventArgs.KeyCode
+		Dim KeyCode As Keys = eventArgs.KeyCode
 		If KeyCode = System.Windows.Forms.Keys.F1 Then
 			Help.ShowHelp(Me, HelpFile, HelpNavigator.Topic, "補足.htm#検索結果")
 		ElseIf KeyCode = System.Windows.Forms.Keys.Escape Then 

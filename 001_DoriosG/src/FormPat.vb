@@ -46,7 +46,7 @@ Friend Class FormPat
 	End Sub
 
 	Private Sub FormPat_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
-		Dim KeyCode As Short = eventArgs.KeyCode
+		Dim KeyCode As Keys = eventArgs.KeyCode
 		Select Case KeyCode
 		Case System.Windows.Forms.Keys.F1
 			Call System.Windows.Forms.Help.ShowHelp(Me, HelpFile, System.Windows.Forms.HelpNavigator.Topic,"問題パターンの作成.htm")
