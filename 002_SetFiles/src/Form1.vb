@@ -91,15 +91,13 @@ Friend Class Form1
     ''' differs from the original.
     ''' </summary>
     Public Sub GetFolder(ByRef FPath As String)
-        Dim dlg As System.Windows.Forms.FolderBrowserDialog
         Dim strPath As String
 
         strPath = FPath
-        dlg = FolderBrowserDialog1
-        dlg.SelectedPath = FPath
+        FolderBrowserDialog1.SelectedPath = FPath
 
-        If dlg.ShowDialog() = Windows.Forms.DialogResult.OK Then
-            FPath = dlg.SelectedPath
+        If FolderBrowserDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
+            FPath = FolderBrowserDialog1.SelectedPath
             If strPath <> FPath Then
                 OkF = True
             Else
@@ -108,6 +106,5 @@ Friend Class Form1
         Else
             OkF = False
         End If
-        dlg = Nothing
     End Sub
 End Class
