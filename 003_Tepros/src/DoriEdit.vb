@@ -317,7 +317,6 @@ Module DoriEdit
     '//**********************************************************
     Private Sub TextKeyDelete()
         Dim W2 As String
-        Dim T1 As String
         Dim WP As Integer
         Dim WL As Integer
         Dim CngF As Integer
@@ -364,9 +363,7 @@ Module DoriEdit
     '//**********************************************************
     Private Sub TextKeyBack()
         Dim W2 As String
-        Dim T1 As String
         Dim WP As Integer
-        Dim WL As Integer
         Dim CngF As Integer
         Dim DT1 As System.Windows.Forms.TextBox
         DT1 = DoriSub.ActiveTextBox

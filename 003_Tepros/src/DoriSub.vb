@@ -195,7 +195,7 @@ Module DoriSub
     ''' caller's value and is never reset here.
     ''' </summary>
     Public Sub ReplaceWord(ByRef WP As String, WA As String, WB As String, Optional ByRef N1 As Integer = 0)
-        Dim P As Integer, Q As Integer, K As Integer, LA As Integer, LB As Integer
+        Dim K As Integer, LA As Integer, LB As Integer
         LA = Len(WA)
         LB = Len(WB)
         K = 1

@@ -1,5 +1,3 @@
-Imports VB = Microsoft.VisualBasic
-Imports VBAll
 ''' <summary>
 ''' Editor window for the figure collection as plain text; LoadF is true from the end of Load until
 ''' the window has closed.

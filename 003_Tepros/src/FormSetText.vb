@@ -1,7 +1,5 @@
 Option Strict Off
 Option Explicit On
-Imports VB = Microsoft.VisualBasic
-Imports System.Drawing.Drawing2D
 Imports System.Drawing.Imaging
 Friend Class FormSetText
     Inherits System.Windows.Forms.Form

@@ -437,7 +437,6 @@ Module VBAll
 
     Public Function NLen(ByVal A As String) As Integer
         Dim IP As Integer
-        Dim I As Integer
         Dim J As Integer
         Dim D As String
         J = Len(A)
@@ -810,7 +809,6 @@ Module VBAll
     Public Sub AddNullData(ByRef W As String, ByVal N As Integer)
         Dim D As String
         Dim E As String
-        Dim F As String
         Dim G As String
         Dim J As Integer
         G = ""
@@ -1426,7 +1424,7 @@ Module VBAll
 
 
         Try
-            Dim S1, S2 As String
+            Dim S1 As String
             S1 = GetSetting(ProjectSubFolder, "Info", "LastDay", "2022/10/01")
 
             Dim Now1 As DateTime
