@@ -38,16 +38,7 @@ Friend Class FormMain
     Private Const cFormFormula As Integer = 2
     Private Const cFormPicLib As Integer = 3
     '-----------------------------------------------
-    Private mnuFileName(7) As System.Windows.Forms.ToolStripMenuItem
-    '-----------------------------------------------
-    Private Const DoMax As Integer = 100
-    ''' <summary>
-    ''' Each of these is 3 by 101 (indices 0..2 and 0..DoMax).
-    ''' </summary>
-    Private DoNo(2, DoMax) As Integer
-    Private DoPos(2, DoMax) As Integer
-    Private DoA(2, DoMax) As String
-    Private DoB(2, DoMax) As String
+    Private mnuFileName(MFile) As System.Windows.Forms.ToolStripMenuItem
 
     Private Sub FormMain_Load( _
                     ByVal eventSender As System.Object, _
@@ -61,7 +52,7 @@ Friend Class FormMain
         mnuFileName(7) = mnuFileName7
         ' GetAppPath must run before anything below that uses SysPath, including LoadTepros and
         ' HelpFile.
-        DoriNo = 4
+        DoriNo = cDoriosT
         GetAppPath()
         GetID()
         SetMainCaption()
@@ -223,20 +214,18 @@ Friend Class FormMain
     End Sub
 
     Private Function GetFormNo() As Integer
-        Dim Temp As Integer
         If Me.ActiveMdiChild Is Nothing Then Return cFormNon
         ' The match is by the form's Name property, so renaming a child form drops it to cFormNon.
         Select Case Me.ActiveMdiChild.Name
             Case "FormTepros"
-                Temp = cFormTepros
+                Return cFormTepros
             Case "FormFormula"
-                Temp = cFormFormula
+                Return cFormFormula
             Case "FormPicLib"
-                Temp = cFormPicLib
+                Return cFormPicLib
             Case Else
-                Temp = cFormNon
+                Return cFormNon
         End Select
-        Return Temp
     End Function
 
     Private Sub MenuFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) _
@@ -581,7 +570,7 @@ Friend Class FormMain
         Dim Temp As String
         Dim I As Integer
         If NFile > 0 Then
-            ' NFile must not exceed 7, the size of mnuFileName.
+            ' NFile must not exceed MFile, the size of mnuFileName.
             For I = 1 To NFile
                 Temp = UserFileName(I)
                 ' Str adds a leading space for positive numbers, which Mid$ strips: Str(3) is "
@@ -592,8 +581,8 @@ Friend Class FormMain
             Next I
             mnuFileSepa4.Visible = True
         End If
-        ' Items beyond NFile are hidden. When NFile is 7 this loop does not run.
-        For I = NFile + 1 To 7
+        ' Items beyond NFile are hidden. When NFile is MFile this loop does not run.
+        For I = NFile + 1 To MFile
             mnuFileName(I).Visible = False
         Next I
     End Sub
@@ -614,8 +603,8 @@ Friend Class FormMain
         End If
 
         Try
-1:          swOpen(FileName, False)
-2:          swWriteData("5.03")
+            swOpen(FileName, False)
+            swWriteData(FileVer)
             swWriteData(LocalUserDataPath)
             swWriteData(DoriSub.ProbPath)
             swWriteData(DoriSub.ScreenFontName)

@@ -18,7 +18,7 @@ Partial Friend Class FormSetPaper
     ' With DoriNo 2 or 3 and MenuNo 0, only an OK button is offered. For DoriNo 2 it just stores
     ' the options.
     Select Case DoriNo        ' 「CrystalActiveXReportView」時を考慮
-      Case 2, 3
+      Case cDoriosR, cDoriosE
         If MenuNo = 0 Then
           btnPrinter.Visible = False
           btnPreview.Visible = False
@@ -63,9 +63,9 @@ Partial Friend Class FormSetPaper
   Private Sub FormSetPaper_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
     If eventArgs.KeyCode = System.Windows.Forms.Keys.F1 Then
       Select Case DoriNo
-        Case 1, 4      ' インデックス スタイル
+        Case cDoriosG, cDoriosT      ' インデックス スタイル
           Help.ShowHelp(Me, HelpFile, HelpNavigator.Topic, "補足.htm#印刷スタイル")  ' ＨＴＭＬヘルプ
-        Case 2      ' ファイル/スタイル
+        Case cDoriosR      ' ファイル/スタイル
           If HelpNo = 0 Then
             Help.ShowHelp(Me, HelpFile, HelpNavigator.Topic, "補足.htm#印刷スタイル")  ' ＨＴＭＬヘルプ
           Else
@@ -164,7 +164,7 @@ Partial Friend Class FormSetPaper
 
   Private Sub btnPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPrint.Click
     GetOption()
-    If DoriNo = 2 And MenuNo = 0 Then ' 「CrystalActiveXReportView」時を考慮
+    If DoriNo = cDoriosR And MenuNo = 0 Then ' 「CrystalActiveXReportView」時を考慮
     Else
       Me.PrintDocument1.DefaultPageSettings = PageSetting
       Me.PrintDialog1.Document = Me.PrintDocument1
@@ -293,15 +293,13 @@ Partial Friend Class FormSetPaper
           PrintDoc = ActiveTextBox.SelectedText
         End If
       End If
-      e.Graphics.MeasureString(PrintDoc, PFont, PS, PSFormat, PLines, Pchars)
-      ' MeasureString's fifth argument receives the characters that fit and the sixth the lines
-      ' filled, so PLines holds a character count and Pchars a line count. Cutting by PLines gives
-      ' exactly the text measured for this page.
-      pstr = PrintDoc.Substring(0, PLines)
+      e.Graphics.MeasureString(PrintDoc, PFont, PS, PSFormat, Pchars, PLines)
+      ' Cutting by Pchars, the characters that fit, gives exactly the text measured for this page.
+      pstr = PrintDoc.Substring(0, Pchars)
       PrinterObject.Graphics.DrawString(pstr, PFont, PBrush, PrintR)
       ' The rest carries over to the next PrintPage call. HasMorePages stays True until nothing is
       ' left.
-      PrintDoc = PrintDoc.Substring(PLines)      ' 停止場所
+      PrintDoc = PrintDoc.Substring(Pchars)      ' 停止場所
       If PrintDoc.Length > 0 Then   ' まだ、データが在る
         PrinterObject.HasMorePages = True
       Else

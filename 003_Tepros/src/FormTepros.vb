@@ -206,7 +206,7 @@ Class FormTepros
 		Next I1
 		
 		'ファイル名の追加
-		If Tepro.NFile < 7 Then Tepro.NFile = Tepro.NFile + 1
+		If Tepro.NFile < MFile Then Tepro.NFile = Tepro.NFile + 1
 		For I1 = 6 To 1 Step -1
 			Tepro.UserFileName(I1 + 1) = Tepro.UserFileName(I1)
 		Next I1
