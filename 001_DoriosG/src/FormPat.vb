@@ -214,9 +214,9 @@ Friend Class FormPat
 			Dim P0 As Integer = PNo1*4-2
 			Dim PT As String = ""
 			' The last block would be pushed off the end, so its four rows are saved,
-			' separated by Chr(10), for undo.
+			' separated by vbLf, for undo.
 			For P1 As Integer = 38 To 41
-				PT=PT & Pat(P1) & Chr(10)
+				PT=PT & Pat(P1) & vbLf
 			Next P1
 			' Rows are copied from the bottom upwards so that no source row is overwritten
 			' before it has been moved.
@@ -239,7 +239,7 @@ Friend Class FormPat
 			Dim P0 As Integer = PNo1*4-2
 			Dim PT As String = ""
 			For P1 As Integer = P0 To P0+3
-				PT=PT & Pat(P1) & Chr(10)
+				PT=PT & Pat(P1) & vbLf
 			Next P1
 			' Rows are copied from the top downwards here, the reverse of the shift-down
 			' order, for the same reason.
