@@ -92,8 +92,6 @@ Module DoriEdit
 
         End Select
 
-        DT1 = Nothing
-
     End Sub
 
 	'//**********************************************************
@@ -178,8 +176,6 @@ Module DoriEdit
 
         End If  '0ならエラーだからね
 
-        DT1 = Nothing
-
     End Sub
 
 	'//**********************************************************
@@ -253,8 +249,6 @@ Module DoriEdit
             DoIndex(DataNo) = P
 
         End If  '0ならエラーだからね
-
-        DT1 = Nothing
 
     End Sub
 
@@ -354,8 +348,6 @@ Module DoriEdit
 
         End If
 
-        DT1 = Nothing
-
     End Sub
 
     '//**********************************************************
@@ -401,8 +393,6 @@ Module DoriEdit
 
         End If
 
-        DT1 = Nothing
-
     End Sub
 
     '//**********************************************************
@@ -446,17 +436,15 @@ Module DoriEdit
                 ' inserting it a second time.
                 KeyAscii = 0
 
-            Case 13    '改行
+            Case Keys.Enter    '改行
                 If Not DoInF Then        'データセット
                     CnfF = 2
                     With DT1
                         WP = .SelectionStart
-                        With DT1
-                            T1 = .SelectedText
-                            W3 = vbCrLf
-                            Call SetDo(CnfF, WP, T1, W3)
-                            .SelectedText = T1
-                        End With
+                        T1 = .SelectedText
+                        W3 = vbCrLf
+                        Call SetDo(CnfF, WP, T1, W3)
+                        .SelectedText = T1
                         .Select(WP, Len(T1))
                     End With
                 Else
@@ -473,8 +461,6 @@ Module DoriEdit
                     DoInF = False
                 End If
         End Select
-
-        DT1 = Nothing
 
     End Sub
 

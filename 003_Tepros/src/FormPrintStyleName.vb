@@ -3,7 +3,7 @@ Friend Class FormPrintStyleName
     Dim IP As Integer
     Dim TextF As Boolean
     Dim QSN As Integer
-    Dim QStyle(10) As PrintStyle
+    Dim QStyle(MPS) As PrintStyle
 
     ''' <summary>
     ''' Builds a one-column, ten-row grid and shows the names of the first NPaperStyle styles.
@@ -19,14 +19,14 @@ Friend Class FormPrintStyleName
             ' out.
             W = CreateGraphics.MeasureString("AA", .Font).Width - CreateGraphics.MeasureString("A", .Font).Width
             .ColumnCount = 1
-            .RowCount = 10
+            .RowCount = MPS
             .RowHeadersWidth = W * 3
             .Columns(0).Width = W * 16
             .Columns(0).HeaderCell.Value = "用紙スタイル名"
             .Columns(0).SortMode = DataGridViewColumnSortMode.NotSortable
             .TopLeftHeaderCell.Value = "  NO"
             ' Row headers show 1 to 10, so grid row I - 1 shows PStyle(I).
-            For I = 1 To 10
+            For I = 1 To MPS
                 .Rows(I - 1).HeaderCell.Value = I.ToString()
             Next
         End With
@@ -45,7 +45,7 @@ Friend Class FormPrintStyleName
 	
     Private Sub FormPrintStyleName_FormClosed(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         Dim I As Integer
-        For I = 10 To 1 Step -1
+        For I = MPS To 1 Step -1
             If PStyle(I).PrintStyleName > "" Then Exit For
         Next
         NPaperStyle = I
@@ -97,7 +97,6 @@ Friend Class FormPrintStyleName
         Dim R1, R2 As Integer
         Index = CInt(DirectCast(eventSender, ToolStripMenuItem).Tag)
         GetSelectRows(DataGridView1, R1, R2)
-        Dim NC As Integer = R2 - R1 + 1
         Dim I As Integer
         Select Case Index
             Case 1
@@ -108,12 +107,12 @@ Friend Class FormPrintStyleName
                 Next
                 ' Moves the rows below the cut range up. For example, cutting 3 to 4 moves 5 to 10
                 ' into 3 to 8, and 9 and 10 get PStyle(0).
-                For I = R2 + 1 To 10
+                For I = R2 + 1 To MPS
                     CopyPrintStyle(PStyle(I), PStyle(R1))
                     DispName(R1)
                     R1 += 1
                 Next
-                For I = R1 To 10
+                For I = R1 To MPS
                     CopyPrintStyle(PStyle(0), PStyle(I))
                     DispName(I)
                 Next
@@ -124,27 +123,27 @@ Friend Class FormPrintStyleName
                     CopyPrintStyle(PStyle(I), QStyle(QSN))
                 Next
             Case 3
-                R2 = 10
+                R2 = MPS
                 ' Runs from the bottom so no row is overwritten before it is moved. With QSN 2 and
                 ' R1 3, rows 3 to 8 move to 5 to 10, and the old 9 and 10 are lost.
-                For I = 10 - QSN To R1 Step -1
+                For I = MPS - QSN To R1 Step -1
                     CopyPrintStyle(PStyle(I), PStyle(R2))
                     DispName(R2)
                     R2 += -1
                 Next
                 ' Only the styles that fit above row 10 are pasted.
-                For I = 1 To Math.Min(QSN, 11 - R1)
+                For I = 1 To Math.Min(QSN, MPS + 1 - R1)
                     CopyPrintStyle(QStyle(I), PStyle(R1))
                     DispName(R1)
                     R1 += 1
                 Next
             Case 4
-                For I = R2 + 1 To 10
+                For I = R2 + 1 To MPS
                     CopyPrintStyle(PStyle(I), PStyle(R1))
                     DispName(R1)
                     R1 += 1
                 Next
-                For I = R1 To 10
+                For I = R1 To MPS
                     CopyPrintStyle(PStyle(0), PStyle(I))
                     DispName(I)
                 Next

@@ -81,7 +81,7 @@ Partial Friend Class FormSelectPro
 		Dim I As Integer
 		
 		Me.ListChap.Items.Clear()
-		For I = 1 To 80
+		For I = 1 To MC
             Me.ListChap.Items.Add(FNListChap(I, Chapter(I)))
         Next 
 		' Chapter numbers are 1-based and list indices 0-based. Setting the index here fires
@@ -104,7 +104,7 @@ Partial Friend Class FormSelectPro
 
         Call LoadSecName(ChapNo)
         Me.ListSec.Items.Clear()
-        For I = 1 To 80
+        For I = 1 To MS
             Me.ListSec.Items.Add(FNListSec(I, Section(ChapNo, I)))
         Next
 

@@ -10,17 +10,6 @@ Class FormTepros
 	
 	Private TeprosFileName As String 'テキストファイル名
 	
-	Private MarginRatioT As Integer 'マージン倍率
-	Private HeadHeight As Integer
-	Private ColF As Integer
-	Private FootHeight As Integer
-	Private MarginT As Integer
-	Private YPHead As Integer
-	Private MK As Integer
-	Private SK As Integer
-	Private YPFoot As Integer
-	Private ProNo As String
-	
 	<System.Diagnostics.DebuggerNonUserCode()> _
 	Public Sub New()
 		MyBase.New()
@@ -59,7 +48,7 @@ Class FormTepros
 	
 	'ファンクションキーを押したとき
 	Private Sub FormTepros_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
-		Dim KeyCode As Short = eventArgs.KeyCode
+		Dim KeyCode As Keys = eventArgs.KeyCode
 		If KeyCode = System.Windows.Forms.Keys.F1 Then
 			Help.ShowHelp(Me, HelpFile, HelpNavigator.Topic, "テキストの作成.htm")
 		End If
@@ -119,7 +108,7 @@ Class FormTepros
 				FFile = TeprosFileName
 				InputOpenFileName(TeprosFileName, Tepro.FilterNo)
 				If OkF = False Then Exit Sub
-				LoadText((TeprosFileName), T1)
+				LoadText(TeprosFileName, T1)
 				If OkF = True Then SetFileName() Else TeprosFileName = FFile : Exit Sub
 				
 				Text1.Text = T1
@@ -138,7 +127,7 @@ Class FormTepros
 				FFile = TeprosFileName
 				InputOpenFileName(TeprosFileName, Fvb)
 				If OkF = False Then Exit Sub
-				LoadText((TeprosFileName), T1)
+				LoadText(TeprosFileName, T1)
 				If OkF = True Then
 					SetFileName()
 					' The name is changed to .txt so a later save doesn't write over the pattern
@@ -160,18 +149,18 @@ Class FormTepros
 					InputSaveFileName(TeprosFileName, Text1.Text)
 					If OkF = False Then Exit Sub
 				End If
-				SaveText((TeprosFileName), Text1.Text)
+				SaveText(TeprosFileName, Text1.Text)
 				
 			Case 6 '名前を付けて保存(Ctrl+W)
 				InputSaveFileName(TeprosFileName, Text1.Text)
 				If OkF = False Then Exit Sub
-				SaveText((TeprosFileName), Text1.Text)
+				SaveText(TeprosFileName, Text1.Text)
 				
 			Case 8
 				'参照ファイル
 				InputOpenFileName(FFile, Tepro.FilterNo)
 				If OkF = False Then Exit Sub
-				LoadText((FFile), T1)
+				LoadText(FFile, T1)
 				With FormRefer
 					.Text = "【参照】" & FFile
 					.Text1.Text = T1
@@ -180,7 +169,6 @@ Class FormTepros
 				ShowForm(FormRefer)
 				
 			Case 10 '用紙設定
-				Dim FormSP As New FormSetPaper
 				FormSetPaper.ShowDialog()
 		End Select
 		
@@ -207,7 +195,7 @@ Class FormTepros
 		
 		'ファイル名の追加
 		If Tepro.NFile < MFile Then Tepro.NFile = Tepro.NFile + 1
-		For I1 = 6 To 1 Step -1
+		For I1 = MFile - 1 To 1 Step -1
 			Tepro.UserFileName(I1 + 1) = Tepro.UserFileName(I1)
 		Next I1
 		Tepro.UserFileName(1) = TeprosFileName
@@ -239,7 +227,7 @@ Class FormTepros
 		End If
 		
 		TeprosFileName = Tepro.UserFileName(Index)
-		LoadText((TeprosFileName), T1)
+		LoadText(TeprosFileName, T1)
 		If OkF = True Then
 			SetFileName()
 		Else
@@ -281,7 +269,7 @@ Class FormTepros
 	Private Sub Text1_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Text1.KeyPress
 		Dim KeyAscii As Integer = Asc(eventArgs.KeyChar)
 		' Esc closes the form, which still goes through the save prompt in FormClosing.
-		If KeyAscii = 27 Then
+		If KeyAscii = Keys.Escape Then
 			Me.Close()
 		Else
 			TextKeyPress(KeyAscii)
@@ -546,13 +534,13 @@ Class FormTepros
 		End If
 		
 		Try
-			swOpen((F), False)
+			swOpen(F, False)
 			' These three header lines must stay in the order LoadText expects: it skips two lines
 			' and reads the style name from the third.
-			swWriteLine((";ProjectName=Tepros"))
-			swWriteLine((";FileVersion=5.03"))
-			swWriteLine((";PrintStyleName=" & Tepro.PrintStyleName))
-			swWrite((T))
+			swWriteLine(";ProjectName=Tepros")
+			swWriteLine(";FileVersion=5.03")
+			swWriteLine(";PrintStyleName=" & Tepro.PrintStyleName)
+			swWrite(T)
 			swClose()
 			SetFileName()
 			WriteF = False
@@ -571,7 +559,7 @@ Class FormTepros
 		Dim T1, T2 As String
 		
 		Try
-			srOpen((F))
+			srOpen(F)
 			' The first two lines are the ";ProjectName=" and ";FileVersion=" header that SaveText
 			' writes, so they are read and dropped.
 			T1 = srReadLine
@@ -597,9 +585,8 @@ Class FormTepros
 		If WriteF = True Then
 			Dim Ret As Integer = MsgBox("テキストを保存しますか。", MsgBoxStyle.YesNoCancel, "テキストの保存")
 			Select Case Ret
-				' 6, 7 and 2 are the MsgBox results for Yes, No and Cancel. On Yes, OkF comes from
-				' the save dialog or SaveText.
-				Case 6
+				' On Yes, OkF comes from the save dialog or SaveText.
+				Case MsgBoxResult.Yes
 					
 					'テキストの保存
 					If F = "" Then
@@ -608,11 +595,11 @@ Class FormTepros
 					End If
 					SaveText(F, T)
 					ResetDo()
-				Case 7
+				Case MsgBoxResult.No
 					'保存しない
 					ResetDo()
 					OkF = True
-				Case 2
+				Case MsgBoxResult.Cancel
 					'キャンセル
 					OkF = False
 			End Select

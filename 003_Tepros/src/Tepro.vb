@@ -158,7 +158,6 @@ Module Tepro
                 W = Mid$(W, L + 2)
             Loop
 
-            NLine = NLine
             ' Drops trailing empty lines. A final ";N" is dropped as well, so no empty column is
             ' started at the end.
             For NLine = NLine To 1 Step -1
@@ -341,7 +340,7 @@ Module Tepro
         Dim WZan As Single
         Dim W1 As String
         Dim WB As String
-        Dim ZanRatio As Single
+        Dim YPZan As Single
 
         ' Numbers are replaced only on the printing pass, so the counters advance once per line.
         If PNum And PrintOutF Then SetProNo(WP)
@@ -396,32 +395,32 @@ Module Tepro
                     ProNo = ""
                     ' Headers and footers use the full sheet width and are drawn at YPHead or
                     ' YPFoot. YP and PrintWidth are then restored, so the body flow is unchanged.
-                    WZan = PrintWidth : ZanRatio = YP
+                    WZan = PrintWidth : YPZan = YP
                     PrintWidth = SheetWidth - MarginLeft - MarginRight
                     If Not PrintOutF Then
                         SetTitleFont(WP)
-                        HeadHeight = HeadHeight + YP - ZanRatio
+                        HeadHeight = HeadHeight + YP - YPZan
                     Else
                         YP = YPHead
                         SetTitleFont(WP)
                         YPHead = YP
                     End If
-                    PrintWidth = WZan : YP = ZanRatio
+                    PrintWidth = WZan : YP = YPZan
                 End If
             Case ";B "
                 If PRat Then
                     ProNo = ""
-                    WZan = PrintWidth : ZanRatio = YP
+                    WZan = PrintWidth : YPZan = YP
                     PrintWidth = SheetWidth - MarginLeft - MarginRight
                     If Not PrintOutF Then
                         SetTitleFont(WP)
-                        FootHeight = FootHeight + YP - ZanRatio
+                        FootHeight = FootHeight + YP - YPZan
                     Else
                         YP = YPFoot
                         SetTitleFont(WP)
                         YPFoot = YP
                     End If
-                    PrintWidth = WZan : YP = ZanRatio
+                    PrintWidth = WZan : YP = YPZan
                 End If
             Case Else
                 ' Puts back the three characters cut off above.
