@@ -1,6 +1,3 @@
-Imports DoriosG.VBAll
-
-
 Friend Class FormFileNo
 
     Private Sub FormFileNo_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load

@@ -64,7 +64,7 @@ Friend Class FormFindCond
 		End If
 	End Sub
 	
-	Private Sub Check1_CheckStateChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles chkSol.CheckStateChanged, chkHnt.CheckStateChanged, chkAns.CheckStateChanged, chkPro.CheckStateChanged
+	Private Sub chkPart_CheckStateChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles chkSol.CheckStateChanged, chkHnt.CheckStateChanged, chkAns.CheckStateChanged, chkPro.CheckStateChanged
 		optPart.Checked = True
 	End Sub
 	

@@ -17,7 +17,7 @@ Friend Class FormSelectPNo
     Private Sub FormSelectPNo_FormClosed(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         VBAll.SaveForm(Me)
     End Sub
-    Private Sub Check1_CheckStateChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles chkP01.CheckStateChanged, chkP02.CheckStateChanged, chkP03.CheckStateChanged, chkP04.CheckStateChanged, chkP05.CheckStateChanged, chkP06.CheckStateChanged, chkP07.CheckStateChanged, chkP08.CheckStateChanged, chkP09.CheckStateChanged, chkP10.CheckStateChanged
+    Private Sub chkP_CheckStateChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles chkP01.CheckStateChanged, chkP02.CheckStateChanged, chkP03.CheckStateChanged, chkP04.CheckStateChanged, chkP05.CheckStateChanged, chkP06.CheckStateChanged, chkP07.CheckStateChanged, chkP08.CheckStateChanged, chkP09.CheckStateChanged, chkP10.CheckStateChanged
         Dim Index As Integer = CInt(CType(eventSender, System.Windows.Forms.CheckBox).Tag)
 
         ' A refused tick is set back unchecked, which re-enters here with CF still 0 and CN = PW,
