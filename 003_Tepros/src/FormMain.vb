@@ -603,8 +603,8 @@ Friend Class FormMain
         End If
 
         Try
-            swOpen(FileName, False)
-            swWriteData(FileVer)
+1:          swOpen(FileName, False)
+2:          swWriteData(FileVer)
             swWriteData(LocalUserDataPath)
             swWriteData(DoriSub.ProbPath)
             swWriteData(DoriSub.ScreenFontName)

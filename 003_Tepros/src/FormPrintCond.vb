@@ -1,5 +1,4 @@
 Imports System.Drawing.Printing
-Imports System.IO
 
 Friend Class FormPrintCond
     Dim PSNo As Integer
@@ -133,7 +132,7 @@ Friend Class FormPrintCond
         ' Items were just cleared, so this always fires cmbStyleName_SelectedIndexChanged. It has
         ' to come after the printer selection so that cmbPaperSize already holds that printer's
         ' sizes.
-        cmbStyleName.SelectedIndex = (PSNo - 1)
+        cmbStyleName.SelectedIndex = PSNo - 1
 
         btnPrint.Enabled = UsableA
         btnPrinter.Enabled = UsableA
@@ -142,9 +141,9 @@ Friend Class FormPrintCond
         LoadF = True
     End Sub
     Private Sub FormPrintCond_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
-        Dim KeyCode As Short = eventArgs.KeyCode
+        Dim KeyCode As Keys = eventArgs.KeyCode
         If KeyCode = System.Windows.Forms.Keys.F1 Then
-            System.Windows.Forms.Help.ShowHelp(Me, HelpFile, HelpNavigator.Topic, CStr("実行.htm"))
+            System.Windows.Forms.Help.ShowHelp(Me, HelpFile, HelpNavigator.Topic, "実行.htm")
         End If
     End Sub
 
@@ -181,7 +180,6 @@ Friend Class FormPrintCond
 
     Private Sub cmbStyleName_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmbStyleName.SelectedIndexChanged
         Dim i As Integer
-        Dim p() As PrintStyle
 
         ' While Load runs, LoadF is False, so selecting a style there only fills the controls.
         ' PSNo is already set by then, and GetPaperStyle must not write the still-empty controls
@@ -190,9 +188,7 @@ Friend Class FormPrintCond
             GetPaperStyle()
             PSNo = cmbStyleName.SelectedIndex + 1
         End If
-        ' Arrays are reference types, so writing through p changes PStyle itself.
-        p = PStyle
-        With p(PSNo)
+        With PStyle(PSNo)
             For i = 0 To cmbPaperSize.Items.Count - 1
                 If GetPaperKind(cmbPaperSize.Items.Item(i)) = .PaperKind Then
                     cmbPaperSize.SelectedIndex = i
@@ -238,7 +234,7 @@ Friend Class FormPrintCond
         For i = 1 To NPaperStyle
             cmbStyleName.Items.Add(PStyle(i).PrintStyleName)
         Next
-        cmbStyleName.SelectedIndex = (PSNo - 1)
+        cmbStyleName.SelectedIndex = PSNo - 1
         LoadF = True
 
     End Sub
@@ -389,11 +385,7 @@ Friend Class FormPrintCond
 
     End Sub
     Private Sub GetPaperStyle()
-        Dim p() As PrintStyle
-
-        ' Writes through p go straight into PStyle.
-        p = PStyle
-        With p(PSNo)
+        With PStyle(PSNo)
             .PaperKind = GetPaperKind(cmbPaperSize.SelectedItem)
 
             If OptionLand.Checked Then
@@ -421,7 +413,7 @@ Friend Class FormPrintCond
         Try
 1:          swOpen(FNm1, False)
 
-2:          swWriteData("5.03")
+2:          swWriteData(FileVer)
 
             ' The field order here must match LoadPrintStyle exactly. The name uses the line
             ' writer, the rest use the data writer.

@@ -5,7 +5,6 @@ Imports VB = Microsoft.VisualBasic
 Friend Class FormReplace
     Inherits System.Windows.Forms.Form
 
-    Public FormNo As Integer
     Public LoadF As Boolean
     Public FormReplaceF As Boolean
     Dim ReplaceP As Integer
@@ -65,7 +64,7 @@ Friend Class FormReplace
         FormReplaceF = True
         SetCom()
     End Sub
-    Private Sub Combo1_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmbBefore.TextChanged
+    Private Sub cmbBefore_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmbBefore.TextChanged
         If cmbBefore.Text > "" Then
             btnNext.Enabled = True
             If FormReplaceF Then btnAllReplace.Enabled = True
@@ -78,7 +77,7 @@ Friend Class FormReplace
         btnReplace.Enabled = False
         FoundF = False
     End Sub
-    Private Sub Combo2_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmbAfter.TextChanged
+    Private Sub cmbAfter_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmbAfter.TextChanged
         ' A new replacement word leaves the found match as it is, so it can still be replaced.
         btnReplace.Enabled = FormReplaceF And FoundF
     End Sub
@@ -164,10 +163,10 @@ Friend Class FormReplace
                 Exit For
             End If
         Next i
-        If N < 20 Then
+        If N < MReplace Then
             j = N : N = N + 1
         Else
-            j = 19
+            j = MReplace - 1
         End If
         For i = j To 1 Step -1
             W(i + 1) = W(i)

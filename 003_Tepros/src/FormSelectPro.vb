@@ -254,14 +254,15 @@ Partial Friend Class FormSelectPro
 		If OutWidth > 0 Then
 			Me.HScroll1.Top = Me.Picture1.Top + H1
 			Me.HScroll1.Width = W1
-			' Scroll values are in 2-pixel units (Paint multiplies by 2). The highest reachable
-			' Value is Maximum - LargeChange + 1, so this makes OutWidth / 2 reachable.
-			Me.HScroll1.Maximum = CInt(OutWidth / 2 + Me.HScroll1.LargeChange - 1)
+			' Scroll values are in ScrollX-pixel units (Paint multiplies by ScrollX). The highest
+			' reachable Value is Maximum - LargeChange + 1, so this makes OutWidth / ScrollX
+			' reachable.
+			Me.HScroll1.Maximum = CInt(OutWidth / ScrollX + Me.HScroll1.LargeChange - 1)
 			Me.HScroll1.SmallChange = CInt(W2 / 40)
             DX = CInt(W2 / 2 * 0.8)
-            ' Swapping LargeChange for DX keeps the reachable top at OutWidth / 2. For example,
-            ' OutWidth 300 and W2 400 give Max 150, DX 160, Max 309, and a reachable 309 - 160 + 1
-            ' = 150, which is 300 px.
+            ' Swapping LargeChange for DX keeps the reachable top at OutWidth / ScrollX. For
+            ' example, OutWidth 300 and W2 400 give Max 150, DX 160, Max 309, and a reachable 309 -
+            ' 160 + 1 = 150, which is 300 px.
             Me.HScroll1.Maximum = Me.HScroll1.Maximum + DX - Me.HScroll1.LargeChange
             Me.HScroll1.LargeChange = DX
             Me.HScroll1.Visible = True
@@ -271,8 +272,8 @@ Partial Friend Class FormSelectPro
 			Me.VScroll1.Top = Me.Picture1.Top
 			Me.VScroll1.Left = Me.Picture1.Left + W1
 			Me.VScroll1.Height = H1
-			' Same 2-pixel scaling as the horizontal bar, applied to OutHeight.
-			Me.VScroll1.Maximum = CInt(OutHeight / 2 + Me.VScroll1.LargeChange - 1)
+			' Same scaling, by ScrollY, as the horizontal bar, applied to OutHeight.
+			Me.VScroll1.Maximum = CInt(OutHeight / ScrollY + Me.VScroll1.LargeChange - 1)
 			Me.VScroll1.SmallChange = CInt(H2 / 40)
             DY = CInt(H2 / 2 * 0.8)
             Me.VScroll1.Maximum = Me.VScroll1.Maximum + DY - Me.VScroll1.LargeChange
@@ -309,23 +310,23 @@ Partial Friend Class FormSelectPro
 
         If DragF = True Then
             ' Dragging moves the view against the mouse. The offset is clamped in pixels, then
-            ' halved into scroll units.
-            NewX = Me.HScroll1.Value * 2 + MouseX - X
+            ' divided into scroll units.
+            NewX = Me.HScroll1.Value * ScrollX + MouseX - X
             If NewX < 0 Then
                 NewX = 0
             ElseIf NewX > OutWidth Then
                 NewX = OutWidth
             End If
-            Me.HScroll1.Value = CInt(NewX / 2)
+            Me.HScroll1.Value = CInt(NewX / ScrollX)
             MouseX = X
 
-            NewY = Me.VScroll1.Value * 2 + MouseY - Y
+            NewY = Me.VScroll1.Value * ScrollY + MouseY - Y
             If NewY < 0 Then
                 NewY = 0
             ElseIf NewY > OutHeight Then
                 NewY = OutHeight
             End If
-            Me.VScroll1.Value = CInt(NewY / 2)
+            Me.VScroll1.Value = CInt(NewY / ScrollY)
             MouseY = Y
         End If
     End Sub
@@ -349,8 +350,8 @@ Partial Friend Class FormSelectPro
                 e.IsInputKey = True
             Case Keys.Down
                 Dim NewY As Integer = Me.VScroll1.Value + Me.VScroll1.SmallChange
-                ' Values count 2-pixel steps, so the last one is OutHeight / 2.
-                If NewY > OutHeight \ 2 Then NewY = OutHeight \ 2
+                ' Values count ScrollY-pixel steps, so the last one is OutHeight / ScrollY.
+                If NewY > OutHeight \ ScrollY Then NewY = OutHeight \ ScrollY
                 Me.VScroll1.Value = NewY
                 e.IsInputKey = True
             Case Keys.Left
@@ -360,7 +361,7 @@ Partial Friend Class FormSelectPro
                 e.IsInputKey = True
             Case Keys.Right
                 Dim NewX As Integer = Me.HScroll1.Value + Me.HScroll1.SmallChange
-                If NewX > OutWidth \ 2 Then NewX = OutWidth \ 2
+                If NewX > OutWidth \ ScrollX Then NewX = OutWidth \ ScrollX
                 Me.HScroll1.Value = NewX
                 e.IsInputKey = True
             ' Enter and Escape are claimed here too, so the picture receives them as input keys.
@@ -371,8 +372,8 @@ Partial Friend Class FormSelectPro
 	
     Private Sub Picture1_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Picture1.Paint
         If Bitmap1 Is Nothing = False Then
-            Dim nX As Integer = Me.HScroll1.Value * 2
-            Dim nY As Integer = Me.VScroll1.Value * 2
+            Dim nX As Integer = Me.HScroll1.Value * ScrollX
+            Dim nY As Integer = Me.VScroll1.Value * ScrollY
 
             Dim GraphRect As Rectangle = New Rectangle(nX, nY, Me.Picture1.Width, Me.Picture1.Height)
             e.Graphics.DrawImage(Bitmap1, 0, 0, GraphRect, System.Drawing.GraphicsUnit.Pixel)

@@ -1,6 +1,5 @@
 Option Strict Off
 Option Explicit On
-Imports System.Drawing.Imaging
 Friend Class FormSetText
     Inherits System.Windows.Forms.Form
 
@@ -77,7 +76,7 @@ Friend Class FormSetText
         DisplaySample()
     End Sub
 
-    Private Sub btnBackColor_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles btnTextBackColor.Click
+    Private Sub btnTextBackColor_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles btnTextBackColor.Click
         With FormMain.ColorDialog1
             ' Colours are held as OLE integers, so convert them to and from Color around the
             ' dialog.
@@ -90,7 +89,7 @@ Friend Class FormSetText
 
     End Sub
 
-    Private Sub btnForeColor_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles btnTextForeColor.Click
+    Private Sub btnTextForeColor_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles btnTextForeColor.Click
 
         With FormMain.ColorDialog1
             .Color = ColorTranslator.FromOle(TextForeColor1)

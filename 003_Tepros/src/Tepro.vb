@@ -1,5 +1,4 @@
 Option Explicit On
-Imports System.Drawing.Printing
 ''' <summary>
 ''' Array bounds below are upper indexes, so PStyle has MPS + 1 slots and UserFileName has MFile +
 ''' 1.
