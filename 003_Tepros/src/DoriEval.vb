@@ -30,7 +30,7 @@ Module DoriEval
     Dim Var(26) As String               ';The variables
     Dim VarF(25) As Integer             ';Flag of the variables
     Dim PR() As Integer = {
-        RM, 5, 5, 4, 4, 3, 2, 2, 2, 2, 1, 9, 9, 7, 8, 6, 6, 6, 6, 6, 6}
+        10, 5, 5, 4, 4, 3, 2, 2, 2, 2, 1, 9, 9, 7, 8, 6, 6, 6, 6, 6, 6}
                                         ';Priority of operator
     Dim RandVal(19) As String           ';Defined values of #
     ''' <summary>
@@ -324,14 +324,14 @@ Module DoriEval
                     WD = ReadStack()
                     SetValue(WP, W1, WD)
                 Case ";"
-                    ' An include ;Pnn, ;Ann, ;Hnn or ;Snn, with nn from 01 to RM, replaces its
+                    ' An include ;Pnn, ;Ann, ;Hnn or ;Snn, with nn from 01 to MPro, replaces its
                     ' four characters with the referenced pattern, followed by the rest of
                     ' this text, and scanning restarts. Index example: ;A03 gives 4·3 + 2 - 3
                     ' = 11.
                     PTX = InStr("PAHS", Mid(WP, P + 1, 1))
                     If PTX > 0 Then
                         VA = Val(Mid(WP, P + 2, 2))
-                        If VA >= 1 And VA <= RM Then
+                        If VA >= 1 And VA <= MPro Then
                             PTX = 4 * VA + PTX - 3
                             If PTF(PTX) = 0 Then
                                 PTF(PTX) = 1
@@ -742,7 +742,7 @@ Module DoriEval
             ' Problems are counted up to the first empty P pattern.
             If Pat(B * 4 - 2) = "" Then Exit Do
             B += 1
-        Loop Until B > RM
+        Loop Until B > MPro
         NPro = B - 1
         HP = Pat(42)
         PL = Pat(43) : PT = 43
@@ -875,7 +875,7 @@ Module DoriEval
         PL = Pat(I)
         If Left(PL, 2) <> V Then Exit Sub
         P1 = Val(Mid(PL, 3, 2))
-        If P1 < 1 Or P1 > RM Then Exit Sub
+        If P1 < 1 Or P1 > MPro Then Exit Sub
         P1 = (P1 - 1) * 4 + Q
         PTD(I) = P1                 ';set route letter
         If Q > 2 Then Exit Sub
@@ -1015,7 +1015,7 @@ Module DoriEval
                 Select Case PX
                     Case 5  ';^
                         TP = 1
-                    Case RM ';!
+                    Case 10 ';!
                         TQ = 1
                     Case Is > 12    ';A,O,=,<,>
                         TP = 1
@@ -1624,7 +1624,7 @@ Module DoriEval
                             EvalW()
                         Loop
                     Else
-                        If VP = RM Then
+                        If VP = 10 Then
                             If PaN = 0 Then
                                 TR = 0
                             Else        'In the parentheses
@@ -1862,7 +1862,7 @@ Module DoriEval
                             Case 4, 9
                                 J = 9
                             Case 10
-                                J = RM
+                                J = 10
                         End Select
                         i = P1
                         ' PopOpe left the popped code at SOpe(P0 + 1), so the scan starts

@@ -344,9 +344,9 @@ Friend Class FormMain
                 BitMapA = New Bitmap(1000, 1000)
                 GraphicsA = Graphics.FromImage(BitMapA)
                 FillBox(0.0!, 0.0!, BitMapA.Width, BitMapA.Height, RGB(255, 255, 255))
-                DeviceNo = 0
+                DeviceNo = cScreen
             Else
-                DeviceNo = 1
+                DeviceNo = cPrinter
             End If
             With FormTepros.Text1
                 ' Text without "DEF:" never counts as a new problem. With it, a changed pattern or
