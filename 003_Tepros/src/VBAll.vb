@@ -455,12 +455,10 @@ Module VBAll
     '値の入力チェック
     Public Sub CheckTextLeave(ByRef Text1 As String, ByVal Min As Integer, ByVal Max As Integer, Optional ByRef A As Integer = 0)
         Dim I As Integer
-        Dim J As Integer
         I = IVal(Text1)
-        J = I
-        If J < Min Then
+        If I < Min Then
             A = Min
-        ElseIf J > Max Then
+        ElseIf I > Max Then
             A = Max
         Else
             A = I
@@ -490,7 +488,7 @@ Module VBAll
     End Function
 
     Public Function MsgYesNoCancel(ByVal A As String) As Integer
-        MsgYesNoCancel = MsgBox(A, MsgBoxStyle.OkCancel Or MsgBoxStyle.AbortRetryIgnore Or MsgBoxStyle.Question, "テプロス")
+        MsgYesNoCancel = MsgBox(A, MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Question, "テプロス")
     End Function
 
     Public Function MsgYesNo(ByVal A As String) As Integer
@@ -838,9 +836,7 @@ Module VBAll
     Public Sub FillData(ByVal dgv As DataGridView, ByVal Row1 As Integer, ByVal Col1 As Integer, ByVal Row2 As Integer, ByVal Col2 As Integer, ByVal FillWord As String)
         Dim I As Integer
         Dim J As Integer
-        Dim D As String
         With dgv
-            D = ""
             For J = Row1 To Row2
                 For I = Col1 To Col2
                     .Rows(J - 1).Cells(I - 1).Value = FillWord
