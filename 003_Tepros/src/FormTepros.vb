@@ -538,7 +538,7 @@ Class FormTepros
 			' These three header lines must stay in the order LoadText expects: it skips two lines
 			' and reads the style name from the third.
 			swWriteLine(";ProjectName=Tepros")
-			swWriteLine(";FileVersion=5.03")
+			swWriteLine(";FileVersion=" & FileVer)
 			swWriteLine(";PrintStyleName=" & Tepro.PrintStyleName)
 			swWrite(T)
 			swClose()
