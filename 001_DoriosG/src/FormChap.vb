@@ -20,10 +20,10 @@ Friend Class FormChap
 
         ' The width of "AA" minus the width of "A" gives one character's advance without the
         ' padding MeasureString adds. At 7 px the default header width is 8 * 7 + 2 = 58.
-        Dim MaxW As Single = (Me.CreateGraphics.MeasureString("AA", DataGridView1.Font)).Width - (Me.CreateGraphics.MeasureString("A", DataGridView1.Font)).Width
+        Dim CharW As Single = Me.CreateGraphics.MeasureString("AA", DataGridView1.Font).Width - Me.CreateGraphics.MeasureString("A", DataGridView1.Font).Width
         DataGridView1.RowCount = MC
         DataGridView1.ColumnCount = 1
-        DataGridView1.RowHeadersWidth = GetKeyInt(Me.Name, "ColWidth0", CInt(8 * MaxW + 2))
+        DataGridView1.RowHeadersWidth = GetKeyInt(Me.Name, "ColWidth0", CInt(8 * CharW + 2))
 
         DataGridView1.Columns(0).AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
         DataGridView1.Columns(0).SortMode = DataGridViewColumnSortMode.NotSortable

@@ -3,7 +3,7 @@ Friend Class FormFileNo
     Private Sub FormFileNo_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
 
         Dim I As Integer
-        Dim MG As Single
+        Dim CharW As Single
 
         LoadForm(Me, Nothing)
 
@@ -13,14 +13,14 @@ Friend Class FormFileNo
         With DataGridView1
             ' One character's width, measured as "AA" minus "A" so the fixed padding MeasureString
             ' adds cancels out; for example 18 minus 11 gives 7.
-            MG = CreateGraphics.MeasureString("AA", .Font).Width - CreateGraphics.MeasureString("A", .Font).Width
+            CharW = CreateGraphics.MeasureString("AA", .Font).Width - CreateGraphics.MeasureString("A", .Font).Width
             .ColumnCount = 2
 
             ' ColWidth0 holds the row header width and ColWidth1 and ColWidth2 the two columns;
             ' the closing handler writes the same keys.
-            .RowHeadersWidth = GetKeyInt(Me.Name, "ColWidth0", CInt(8 * MG + 2))
-            .Columns(0).Width = GetKeyInt(Me.Name, "ColWidth1", CInt(20 * MG))
-            .Columns(1).Width = GetKeyInt(Me.Name, "ColWidth2", CInt(15 * MG))
+            .RowHeadersWidth = GetKeyInt(Me.Name, "ColWidth0", CInt(8 * CharW + 2))
+            .Columns(0).Width = GetKeyInt(Me.Name, "ColWidth1", CInt(20 * CharW))
+            .Columns(1).Width = GetKeyInt(Me.Name, "ColWidth2", CInt(15 * CharW))
             .Columns(0).SortMode = DataGridViewColumnSortMode.NotSortable
             .Columns(1).SortMode = DataGridViewColumnSortMode.NotSortable
 

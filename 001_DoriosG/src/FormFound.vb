@@ -24,7 +24,7 @@ Partial Friend Class FormFound
 	
 	'複数フォームフォーム表示処理（一覧表示）
 	Private Sub FormFound_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
-        Dim W_Width0 As Single
+        Dim CharW As Single
 		LoadForm(Me)
         '------------------------------------------------------------------
         DataGridView1.ContextMenuStrip = FormMain.ContextMenuStrip1 '右クリックメニューを表示
@@ -34,13 +34,13 @@ Partial Friend Class FormFound
         With DataGridView1
             ' The width of one character is the width of "AA" minus the width of "A". The padding
             ' MeasureString adds to each string cancels out.
-            W_Width0 = CreateGraphics().MeasureString("AA", .Font).Width - Me.CreateGraphics().MeasureString("A", .Font).Width
+            CharW = CreateGraphics().MeasureString("AA", .Font).Width - Me.CreateGraphics().MeasureString("A", .Font).Width
             .ColumnCount = 1
             .TopLeftHeaderCell.Value = "NO"
             .Columns(0).HeaderCell.Value = "章 節 RN 節名"
             ' Default row header width is eight characters plus 2 pixels. For example, a 6-pixel
             ' character gives 50. A width the user saved under "ColWidth0" takes priority.
-            .RowHeadersWidth = GetKeyInt(Me.Name, "ColWidth0", W_Width0 * 8 + 2)
+            .RowHeadersWidth = GetKeyInt(Me.Name, "ColWidth0", CharW * 8 + 2)
             .Columns(0).AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
             .Columns(0).SortMode = DataGridViewColumnSortMode.NotSortable
         End With

@@ -22,7 +22,7 @@ Friend Class FormSec
     End Sub
 
     Private Sub FormSec_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
-        Dim W00 As Single
+        Dim CharW As Single
 
         LoadForm(Me, Nothing)
         DataGridView1.ContextMenuStrip = My.Forms.FormMain.ContextMenuStrip1
@@ -32,11 +32,11 @@ Friend Class FormSec
         With DataGridView1
             ' Subtracting the width of one "A" from the width of "AA" cancels the fixed margin
             ' that MeasureString adds, leaving the width of one character.
-            W00 = Me.CreateGraphics.MeasureString("AA", .Font).Width - Me.CreateGraphics.MeasureString("A", .Font).Width
+            CharW = Me.CreateGraphics.MeasureString("AA", .Font).Width - Me.CreateGraphics.MeasureString("A", .Font).Width
             ' There is one row per section number, 1 to 80.
             .RowCount = MS
             .ColumnCount = 1
-            .RowHeadersWidth = GetKeyInt(Me.Name, "ColWidth0", 8 * W00 + 2)
+            .RowHeadersWidth = GetKeyInt(Me.Name, "ColWidth0", 8 * CharW + 2)
             .Columns(0).AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
             .Columns(0).SortMode = DataGridViewColumnSortMode.NotSortable
         End With
