@@ -9,7 +9,7 @@ Friend Class FormPrintStyleName
     ''' Builds a one-column, ten-row grid and shows the names of the first NPaperStyle styles.
     ''' </summary>
     Private Sub FormPrintStyleName_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
-        Dim W As Single
+        Dim CharW As Single
         Dim I As Integer
         LoadForm(Me)
         DataGridView1.Font = New Font(ScreenFontName, ScreenFontSize)
@@ -17,11 +17,11 @@ Friend Class FormPrintStyleName
         With DataGridView1
             ' Width of one "A", taken as a difference so the padding MeasureString adds cancels
             ' out.
-            W = CreateGraphics.MeasureString("AA", .Font).Width - CreateGraphics.MeasureString("A", .Font).Width
+            CharW = CreateGraphics.MeasureString("AA", .Font).Width - CreateGraphics.MeasureString("A", .Font).Width
             .ColumnCount = 1
             .RowCount = MPS
-            .RowHeadersWidth = W * 3
-            .Columns(0).Width = W * 16
+            .RowHeadersWidth = CharW * 3
+            .Columns(0).Width = CharW * 16
             .Columns(0).HeaderCell.Value = "用紙スタイル名"
             .Columns(0).SortMode = DataGridViewColumnSortMode.NotSortable
             .TopLeftHeaderCell.Value = "  NO"

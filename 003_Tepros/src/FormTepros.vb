@@ -83,7 +83,7 @@ Class FormTepros
 	'Fileメニュー
 	Public Sub MenuFile(ByVal Index As Integer)
 		Dim FFile, T1 As String
-		Dim Fvb As Integer
+		Dim PatFilterNo As Integer
 		
 		FFile = ""
 		T1 = ""
@@ -123,15 +123,15 @@ Class FormTepros
 					QuerySaveText(TeprosFileName, Text1.Text)
 					If OkF = False Then Exit Sub
 				End If
-				Fvb = 2
+				PatFilterNo = 2
 				FFile = TeprosFileName
-				InputOpenFileName(TeprosFileName, Fvb)
+				InputOpenFileName(TeprosFileName, PatFilterNo)
 				If OkF = False Then Exit Sub
 				LoadText(TeprosFileName, T1)
 				If OkF = True Then
 					SetFileName()
 					' The name is changed to .txt so a later save doesn't write over the pattern
-					' file. Fvb is a local so Tepro.FilterNo keeps its value.
+					' file. PatFilterNo is a local so Tepro.FilterNo keeps its value.
 					TeprosFileName = System.IO.Path.ChangeExtension(TeprosFileName, "txt")
 				Else
 					TeprosFileName = FFile
