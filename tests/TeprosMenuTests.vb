@@ -13,33 +13,12 @@ Public Class TeprosMenuTests
                                     Cond.chkHint.Checked = False
                                     Cond.chkRatio.Checked = True
                                     Cond.chkProNo.Checked = True
-                                End Sub)
+                                End Sub).Text
         Dim Order = {"小テスト", "1．問題A", "【答え】答えA", "2．問題B", "【答え】答えB", "終わり"}.Select(Function(W) Printed.IndexOf(W)).ToArray()
         Assert.DoesNotContain(-1, Order)
         Assert.Equal(Order.OrderBy(Function(I) I), Order)
         Assert.DoesNotContain("ヒントA", Printed)
     End Sub
-
-    ''' <summary>
-    ''' Prints the editor's text to the PDF printer with the options set by Choose. The test's own
-    ''' call makes the user a licensed one; the print window is made anew.
-    ''' </summary>
-    Private Function PrintText(ByVal Choose As Action(Of Tepros.FormPrintCond)) As String
-        Dim Before = PdfFiles()
-        Tepros.VBAll.UsableA = True
-        TForms.FormPrintCond = Nothing
-        Try
-            Click(F.MenuExe, F.MenuPrint2, Sub(D)
-                                               Dim Cond = CType(D, Tepros.FormPrintCond)
-                                               Cond.chkRatio.Checked = False
-                                               Choose(Cond)
-                                               Cond.btnPrint.PerformClick()
-                                           End Sub)
-        Finally
-            Tepros.VBAll.UsableA = False
-        End Try
-        Return PrintedPdf(Before).Text
-    End Function
 
     <Fact>
     Public Sub SortingPrintsAnswersBeforeSolutionsAndNumberingStartsWhereSet()
@@ -49,7 +28,7 @@ Public Class TeprosMenuTests
                                     For Each Box In {Cond.chkPro, Cond.chkAns, Cond.chkSol, Cond.chkProNo, Cond.chkSort}
                                         Box.Checked = True
                                     Next
-                                End Sub)
+                                End Sub).Text
         Dim Order = {"5．問題C", "【答え】答えC", "【解答】解答C", "6．問題E", "【解答】解答E"}.Select(Function(W) Printed.IndexOf(W)).ToArray()
         Assert.DoesNotContain(-1, Order)
         Assert.Equal(Order.OrderBy(Function(I) I), Order)
@@ -69,7 +48,7 @@ Public Class TeprosMenuTests
                                       Cond.chkAns.Checked = True
                                       ' A click sets CheckState; under Mono, setting Checked raises no CheckStateChanged.
                                       If Ask Then Cond.chkNewPro.CheckState = CheckState.Checked
-                                  End Sub))
+                                  End Sub).Text)
         Next
         ' New problems are offered for the changed text only.
         Assert.Equal({True, False, False}, Ticked)

@@ -23,6 +23,28 @@ Module TeprosApp
         End If
         Return TForms.FormMain
     End Function
+
+    ''' <summary>
+    ''' Prints the editor's text to the PDF printer with the options set by Choose. The test's own
+    ''' call makes the user a licensed one, who may print; the print window is made anew, as at a
+    ''' new start, since it enables its buttons when it first loads.
+    ''' </summary>
+    Public Function PrintText(ByVal Choose As Action(Of Tepros.FormPrintCond)) As (Text As String, Pages As Integer)
+        Dim Before = PdfFiles()
+        Tepros.VBAll.UsableA = True
+        TForms.FormPrintCond = Nothing
+        Try
+            Click(TForms.FormMain.MenuExe, TForms.FormMain.MenuPrint2, Sub(D)
+                                                                           Dim Cond = CType(D, Tepros.FormPrintCond)
+                                                                           Cond.chkRatio.Checked = False
+                                                                           Choose(Cond)
+                                                                           Cond.btnPrint.PerformClick()
+                                                                       End Sub)
+        Finally
+            Tepros.VBAll.UsableA = False
+        End Try
+        Return PrintedPdf(Before)
+    End Function
 End Module
 
 <Collection("One user")>
@@ -53,44 +75,25 @@ Public Class TeprosTests
 
     <Fact>
     Public Sub PrintsATextOfSeveralPagesInTwoColumnsWithEveryLineOnceAndInOrder()
-        Dim F = TeprosApp.Main()
-        ' Prints Text from the print window, set up first by Ask.
-        Dim Print = Function(Text As String, Ask As Action(Of Tepros.FormPrintCond))
-                        TForms.FormTepros.Activate()
-                        TForms.FormTepros.Text1.Text = Text
-                        Dim Before = PdfFiles()
-                        ' The test's own call makes the user a licensed one, who may print; the
-                        ' print window is made anew, as at a new start, since it enables its
-                        ' buttons when it first loads.
-                        Tepros.VBAll.UsableA = True
-                        TForms.FormPrintCond = Nothing
-                        Try
-                            Answering(Sub() F.MenuPrint2.PerformClick(), OnDialog:=Sub(D)
-                                                                                      CType(D, Tepros.FormPrintCond).chkRatio.Checked = False
-                                                                                      Ask(CType(D, Tepros.FormPrintCond))
-                                                                                      CType(D, Tepros.FormPrintCond).btnPrint.PerformClick()
-                                                                                  End Sub)
-                        Finally
-                            Tepros.VBAll.UsableA = False
-                        End Try
-                        Return PrintedPdf(Before)
-                    End Function
+        TeprosApp.Main()
         Dim Lines = Enumerable.Range(1, 1010).Select(Function(I) "行" & I.ToString("0000")).ToArray()
         ' Style 2, "Ｂ４縦２段": B4 paper in two columns.
-        Dim Printed = Print(String.Join(vbCrLf, Lines), Sub(C) C.cmbStyleName.SelectedIndex = 1)
+        TForms.FormTepros.Activate()
+        TForms.FormTepros.Text1.Text = String.Join(vbCrLf, Lines)
+        Dim Printed = PrintText(Sub(C) C.cmbStyleName.SelectedIndex = 1)
         Assert.Equal(Lines, Text.RegularExpressions.Regex.Matches(Printed.Text, "行\d{4}").Cast(Of Text.RegularExpressions.Match).Select(Function(M) M.Value))
         Assert.InRange(Printed.Pages, 9, 10)
         ' Numbered and sorted: "■=12 " sets the number and the "●" after it is numbered too, and
         ' an untagged line after a ratio line that ends the column keeps its place.
+        TForms.FormTepros.Text1.Text = String.Join(vbCrLf, {"■=12 ●甲", ";P 問一", ";S 解一", ";A 答一", ";R 1N", "見出し", ";S 解二", ";A 答二"})
         Try
-            Printed = Print(String.Join(vbCrLf, {"■=12 ●甲", ";P 問一", ";S 解一", ";A 答一", ";R 1N", "見出し", ";S 解二", ";A 答二"}),
-                            Sub(C)
-                                C.chkPro.Checked = True
-                                C.chkAns.Checked = True
-                                C.chkSol.Checked = True
-                                C.chkProNo.Checked = True
-                                C.chkSort.Checked = True
-                            End Sub)
+            Printed = PrintText(Sub(C)
+                                    C.chkPro.Checked = True
+                                    C.chkAns.Checked = True
+                                    C.chkSol.Checked = True
+                                    C.chkProNo.Checked = True
+                                    C.chkSort.Checked = True
+                                End Sub)
         Finally
             Tepros.Tepro.PNum = False
             Tepros.Tepro.SortItemF = False
